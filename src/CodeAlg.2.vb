@@ -1,0 +1,2 @@
+Partial Module CodeAlg
+End Module

@@ -1,0 +1,7 @@
+Partial Module CodeAlg
+
+#Region "Global Variables"
+
+#End Region
+
+End Module
