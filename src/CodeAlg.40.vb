@@ -1,8 +1,4 @@
-Module CodeAlg
- Public WithEvents Окно10КнопкаОбновить0 As runB
- 
-Public WithEvents Окно30Меню1_КопВсе0 As runMMs
- 
+Partial Module CodeAlg
 Public Sub Окно30Меню1_КопВсе0_Click(sender As Object, e As EventArgs) Handles Окно30Меню1_КопВсе0.Click
 ' Does nothing while isINITIALIZATED is set.
 If peremens.RunProj.isINITIALIZATED Then Exit Sub

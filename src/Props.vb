@@ -1,0 +1,770 @@
+Imports System.IO
+Imports System.Text
+
+''' <summary>
+''' The members the handlers call on an object's Props, late bound, for the object it belongs to.
+''' Values are text: "Да"/"Нет" for yes and no, numbers and 1-based positions as text ("0" is
+''' not found); rows and columns of a table are 0-based. Assigning New Object() {x} stores x.
+''' </summary>
+Public Class Props
+    Private ReadOnly o As Object
+
+    Public Sub New(ByVal owner As Object)
+        o = owner
+    End Sub
+
+#Region "Values"
+    ''' <summary>A value assigned as New Object() {x} is x.</summary>
+    Private Shared Function Un(ByVal value As Object) As Object
+        If TypeOf value Is Object() Then Return CType(value, Object())(0)
+        Return value
+    End Function
+
+    Private Shared Function S(ByVal value As Object) As String
+        Return CStr(If(Un(value), ""))
+    End Function
+
+    Private Shared Function N(ByVal value As Object) As Integer
+        Return CInt(Int(ToDouble(Un(value))))
+    End Function
+
+    Public Shared Function RandomNumber(ByVal upTo As Object) As String
+        Static generator As New Random()
+        Return CStr(generator.Next(N(upTo)))
+    End Function
+
+    Public Property Text As Object
+        Get
+            If TypeOf o Is runM Then Return o.Value
+            Return o.Text
+        End Get
+        Set(ByVal value As Object)
+            If TypeOf o Is runM Then o.Value = S(value) Else o.Text = S(value)
+        End Set
+    End Property
+
+    Public Property Value As Object
+        Get
+            Return o.Value
+        End Get
+        Set(ByVal value As Object)
+            o.Value = S(value)
+        End Set
+    End Property
+
+    Public Property Visible As Object
+        Get
+            Return Da(o.Visible)
+        End Get
+        Set(ByVal value As Object)
+            o.Visible = returnBoolean(Un(value))
+        End Set
+    End Property
+
+    Public Property Enabled As Object
+        Get
+            Return Da(o.Enabled)
+        End Get
+        Set(ByVal value As Object)
+            o.Enabled = returnBoolean(Un(value))
+        End Set
+    End Property
+
+    Public Property Checked As Object
+        Get
+            Return Da(o.Checked)
+        End Get
+        Set(ByVal value As Object)
+            o.Checked = returnBoolean(Un(value))
+        End Set
+    End Property
+
+    Private imagePath As String = ""
+    ''' <summary>The image's path as it was set ("Никакой" for none); the picture is read through a stream.</summary>
+    Public Property Image As Object
+        Get
+            Return imagePath
+        End Get
+        Set(ByVal value As Object)
+            imagePath = Trim(S(value))
+            If File.Exists(FilePath(imagePath)) Then
+                o.Image = Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(FilePath(imagePath))))
+            Else
+                o.Image = Nothing
+            End If
+        End Set
+    End Property
+
+    Public WriteOnly Property Imagealign As Object
+        Set(ByVal value As Object)
+            Select Case S(value)
+                Case "низ" : o.ImageAlign = ContentAlignment.BottomCenter
+                Case "слева" : o.ImageAlign = ContentAlignment.MiddleLeft
+                Case Else : o.ImageAlign = ContentAlignment.MiddleCenter
+            End Select
+        End Set
+    End Property
+
+    Public Sub Bringtofront()
+        o.BringToFront()
+    End Sub
+
+    ''' <summary>Opens a link through explorer; a link label opens its own text.</summary>
+    Public InternetLink As String = "Да"
+    Public Sub GoInternetLink(ByVal link As Object)
+        Run("explorer", If(link, o.Text))
+    End Sub
+
+    ''' <summary>Counts a timer's ticks.</summary>
+    Public IntervalCount As Integer
+    Public Sub Start()
+        o.Start()
+    End Sub
+    Public Sub [Stop]()
+        o.Stop()
+    End Sub
+#End Region
+
+#Region "Windows"
+    ''' <summary>"Да" for the main window, whose closing ends the program.</summary>
+    Public MainForm As String = "Нет"
+    Public ForbidClose As String = "Нет"
+
+    Public ReadOnly Property Width As Object
+        Get
+            Return CStr(o.Width)
+        End Get
+    End Property
+
+    Public WriteOnly Property X As Object
+        Set(ByVal value As Object)
+            o.Left = N(value)
+        End Set
+    End Property
+
+    Public Property TopMost As Object
+        Get
+            Return Da(o.TopMost)
+        End Get
+        Set(ByVal value As Object)
+            o.TopMost = returnBoolean(Un(value))
+        End Set
+    End Property
+
+    ''' <summary>Percent: 100 is opaque.</summary>
+    Public WriteOnly Property Opacity As Object
+        Set(ByVal value As Object)
+            o.Opacity = ToDouble(Un(value)) / 100
+        End Set
+    End Property
+
+    Public WriteOnly Property Formborderstyle As Object
+        Set(ByVal value As Object)
+            If S(value) = "фиксированное окно инструментов" Then o.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedToolWindow Else o.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
+        End Set
+    End Property
+
+    Public WriteOnly Property Windowstate As Object
+        Set(ByVal value As Object)
+            Select Case S(value)
+                Case "свернутый" : o.WindowState = FormWindowState.Minimized
+                Case "развернутый" : o.WindowState = FormWindowState.Maximized
+                Case Else : o.WindowState = FormWindowState.Normal
+            End Select
+        End Set
+    End Property
+
+    Public Sub Show()
+        o.Show()
+    End Sub
+    Public Sub Hide()
+        o.Hide()
+    End Sub
+    Public Sub Close()
+        o.Close()
+    End Sub
+#End Region
+
+#Region "Text objects and _Текст"
+    Private Shared Function Lines(ByVal text As Object) As String()
+        Return S(text).Replace(vbCrLf, vbLf).Split(vbLf(0))
+    End Function
+
+    ''' <summary>Line n (1-based) of the object's text, or of the text given.</summary>
+    Public Function Line(ByVal ParamArray args As Object()) As String
+        Dim all As String() = Lines(If(args.Length = 1, o.Text, args(0)))
+        Dim index As Integer = N(args(args.Length - 1))
+        If index < 1 OrElse index > all.Length Then Return ""
+        Return all(index - 1)
+    End Function
+
+    Public ReadOnly Property Linescount As Object
+        Get
+            Return CStr(Lines(o.Text).Length)
+        End Get
+    End Property
+
+    ''' <summary>Part n (1-based) of the text cut at the delimiter; "" past the last.</summary>
+    Public Function Split(ByVal text As Object, ByVal delimiter As Object, ByVal n As Object) As String
+        Dim parts As String() = S(text).Split(New String() {S(delimiter)}, StringSplitOptions.None)
+        Dim index As Integer = Props.N(n)
+        If index < 1 OrElse index > parts.Length Then Return ""
+        Return parts(index - 1)
+    End Function
+
+    Public Function Splitcount(ByVal text As Object, ByVal delimiter As Object) As String
+        Return CStr(S(text).Split(New String() {S(delimiter)}, StringSplitOptions.None).Length)
+    End Function
+
+    Public Function Indexof(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
+        Return CStr(InStr(Math.Max(1, N(start)), S(text), S(part), CompareMethod.Binary))
+    End Function
+
+    Public Function Indexofignorecase(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
+        Return CStr(InStr(Math.Max(1, N(start)), S(text), S(part), CompareMethod.Text))
+    End Function
+
+    ''' <summary>The position of part outside the quoted stretches of the text.</summary>
+    Public Function Indexofwithoutquotes(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
+        Dim chars As Char() = S(text).ToCharArray()
+        Dim quoted As Boolean = False
+        For i As Integer = 0 To chars.Length - 1
+            If chars(i) = """"c Then quoted = Not quoted
+            If quoted OrElse chars(i) = """"c Then chars(i) = ChrW(0)
+        Next
+        Return Indexof(New String(chars), part, start)
+    End Function
+
+    ''' <summary>The number of the first line from start on that holds part, "0" if none.</summary>
+    Public Function Indexofline(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
+        Dim all As String() = Lines(text)
+        For i As Integer = Math.Max(1, N(start)) To all.Length
+            If InStr(all(i - 1), S(part), CompareMethod.Text) > 0 Then Return CStr(i)
+        Next
+        Return "0"
+    End Function
+
+    Public Function Substring(ByVal text As Object, ByVal start As Object, ByVal length As Object) As String
+        If N(length) < 1 OrElse N(start) < 1 Then Return ""
+        Return Mid(S(text), N(start), N(length))
+    End Function
+
+    Public Function Remove(ByVal text As Object, ByVal start As Object, ByVal length As Object) As String
+        Dim t As String = S(text)
+        If N(start) < 1 OrElse N(start) > t.Length Then Return t
+        Return Left(t, N(start) - 1) & Mid(t, N(start) + Math.Max(0, N(length)))
+    End Function
+
+    ''' <summary>Puts part into the text so that it starts at the position.</summary>
+    Public Function Insert(ByVal text As Object, ByVal position As Object, ByVal part As Object) As String
+        Dim t As String = S(text)
+        Dim at As Integer = Math.Min(Math.Max(1, N(position)), t.Length + 1)
+        Return Left(t, at - 1) & S(part) & Mid(t, at)
+    End Function
+
+    Public Function Trimall(ByVal text As Object) As String
+        Return S(text).Trim()
+    End Function
+
+    Public Function Trimstart(ByVal text As Object) As String
+        Return S(text).TrimStart()
+    End Function
+
+    ''' <summary>Drops the last character.</summary>
+    Public Function Trimend(ByVal text As Object) As String
+        Dim t As String = S(text)
+        Return If(t.Length = 0, t, t.Substring(0, t.Length - 1))
+    End Function
+
+    ''' <summary>"Нет" when the text holds part.</summary>
+    Public Function Consistno(ByVal text As Object, ByVal part As Object) As String
+        Return Da(Not S(text).Contains(S(part)))
+    End Function
+
+    Public Function Putinquotes(ByVal text As Object) As String
+        Return """" & S(text) & """"
+    End Function
+
+    Public Function Deletequotes(ByVal text As Object) As String
+        Return S(text).Replace("""", "")
+    End Function
+
+    Public Function Replaceall(ByVal text As Object, ByVal part As Object, ByVal replacement As Object) As String
+        If S(part) = "" Then Return S(text)
+        Return S(text).Replace(S(part), S(replacement))
+    End Function
+
+    Public Function Replaceone(ByVal text As Object, ByVal part As Object, ByVal replacement As Object) As String
+        Dim at As Integer = InStr(S(text), S(part), CompareMethod.Binary)
+        If at = 0 OrElse S(part) = "" Then Return S(text)
+        Return Left(S(text), at - 1) & S(replacement) & Mid(S(text), at + S(part).Length)
+    End Function
+
+    Public Function Charslength(ByVal text As Object) As String
+        Return CStr(S(text).Length)
+    End Function
+#End Region
+
+#Region "_Файлы и папки"
+    ''' <summary>
+    ''' A Windows path as the handlers write it: "\" parts folders, and a path that begins with
+    ''' "\" is taken from the program's folder.
+    ''' </summary>
+    Public Shared Function FilePath(ByVal path As Object) As String
+        Dim p As String = Trim(S(path))
+        If p.StartsWith("\") Then p = Papks("папка проекта") & p.Substring(1)
+        Return p.Replace("\"c, IO.Path.DirectorySeparatorChar)
+    End Function
+
+    ''' <summary>"cp866", "юникод" (UTF-16 with its mark) or "по умолчанию".</summary>
+    Public Shared Function Enc(ByVal name As Object) As Encoding
+        Select Case LCase(S(name))
+            Case "cp866" : Return Encoding.GetEncoding(866)
+            Case "юникод" : Return Encoding.Unicode
+            Case Else : Return Encoding.Default
+        End Select
+    End Function
+
+    Public Function Existfile(ByVal path As Object) As String
+        Return Da(S(path) <> "" AndAlso File.Exists(FilePath(path)))
+    End Function
+
+    Public Sub Delete(ByVal path As Object)
+        If Existfile(path) = "Да" Then File.Delete(FilePath(path))
+    End Sub
+
+    Public Sub Copy(ByVal source As Object, ByVal target As Object)
+        File.Copy(FilePath(source), FilePath(target), True)
+    End Sub
+
+    Public Function Getfilesize(ByVal path As Object) As String
+        If Existfile(path) = "Нет" Then Return "0"
+        Return CStr(New FileInfo(FilePath(path)).Length)
+    End Function
+
+    Public Function Getfilename(ByVal path As Object) As String
+        Return IO.Path.GetFileName(FilePath(path))
+    End Function
+
+    Public Function Getfilenamewithoutextension(ByVal path As Object) As String
+        Return IO.Path.GetFileNameWithoutExtension(FilePath(path))
+    End Function
+
+    ''' <summary>Each file of that name under the folder, each followed by "; ".</summary>
+    Public Function Findfile(ByVal folder As Object, ByVal name As Object) As String
+        If S(name) = "" OrElse Not Directory.Exists(FilePath(folder)) Then Return ""
+        Dim found As New StringBuilder()
+        For Each path As String In Directory.GetFiles(FilePath(folder), S(name), SearchOption.AllDirectories)
+            found.Append(path & "; ")
+        Next
+        Return found.ToString()
+    End Function
+
+    Public Function Openfile(ByVal path As Object, ByVal encoding As Object) As String
+        If Existfile(path) = "Нет" Then Return ""
+        Return File.ReadAllText(FilePath(path), Enc(encoding))
+    End Function
+
+    Public Sub Saveinfile(ByVal path As Object, ByVal text As Object, ByVal encoding As Object)
+        File.WriteAllText(FilePath(path), S(text), Enc(encoding))
+    End Sub
+
+    Public Sub Appendtext(ByVal path As Object, ByVal text As Object, ByVal encoding As Object)
+        File.AppendAllText(FilePath(path), S(text), Enc(encoding))
+    End Sub
+#End Region
+
+#Region "_Система, _Дата, _Прерывания"
+    ''' <summary>
+    ''' Runs a program and returns what it printed, decoded. A program text of several lines
+    ''' starts its first line and writes the others to its standard input.
+    ''' </summary>
+    Public Function Runwithresult(ByVal program As Object, ByVal arguments As Object, ByVal encoding As Object) As String
+        Dim input As String() = Lines(program)
+        Dim start As New ProcessStartInfo(input(0), S(arguments)) With {
+            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True,
+            .RedirectStandardError = True, .StandardOutputEncoding = Enc(encoding), .StandardErrorEncoding = Enc(encoding)}
+        Using running As Process = Process.Start(start)
+            Dim errors = running.StandardError.ReadToEndAsync()
+            For i As Integer = 1 To input.Length - 1
+                running.StandardInput.WriteLine(input(i))
+            Next
+            running.StandardInput.Close()
+            Dim printed As String = running.StandardOutput.ReadToEnd() & errors.Result
+            running.WaitForExit()
+            Return printed
+        End Using
+    End Function
+
+    ''' <summary>Starts a program and returns at once.</summary>
+    Public Sub Run(ByVal program As Object, ByVal arguments As Object)
+        Process.Start(New ProcessStartInfo(S(program), S(arguments)) With {.UseShellExecute = False})
+    End Sub
+
+    Public Sub Restart()
+        Run("shutdown.exe", "/r /t 0")
+    End Sub
+
+    Public WriteOnly Property Clipboardtext As Object
+        Set(ByVal value As Object)
+            If S(value) = "" Then Clipboard.Clear() Else Clipboard.SetText(S(value))
+        End Set
+    End Property
+
+    Public ReadOnly Property Now As Object
+        Get
+            Return DateTime.Now.ToString()
+        End Get
+    End Property
+
+    Public ReadOnly Property Today As Object
+        Get
+            Return DateTime.Today.ToShortDateString()
+        End Get
+    End Property
+
+    ''' <summary>Errors are skipped by the handler's own On Error Resume Next; this only says so.</summary>
+    Public Property Ignoreerrors As Object = True
+#End Region
+
+#Region "_Реестр"
+    ''' <summary>"HKCU\Software\x" is the key Software\x of HKEY_CURRENT_USER.</summary>
+    Public Shared Function RegistryKeyOf(ByVal path As String, ByVal writable As Boolean) As Microsoft.Win32.RegistryKey
+        Dim root As String = path.Split("\"c)(0)
+        Dim rest As String = If(path.Contains("\"), path.Substring(root.Length + 1), "")
+        Dim hive As Microsoft.Win32.RegistryKey
+        Select Case UCase(root)
+            Case "HKEY_CURRENT_USER", "HKCU" : hive = Microsoft.Win32.Registry.CurrentUser
+            Case "HKEY_LOCAL_MACHINE", "HKLM" : hive = Microsoft.Win32.Registry.LocalMachine
+            Case "HKEY_CLASSES_ROOT", "HKCR" : hive = Microsoft.Win32.Registry.ClassesRoot
+            Case "HKEY_USERS", "HKU" : hive = Microsoft.Win32.Registry.Users
+            Case "HKEY_CURRENT_CONFIG", "HKCC" : hive = Microsoft.Win32.Registry.CurrentConfig
+            Case Else : Return Nothing
+        End Select
+        If rest = "" Then Return hive
+        If writable Then Return hive.CreateSubKey(rest)
+        Return hive.OpenSubKey(rest)
+    End Function
+
+    Public Function Existsubkey(ByVal key As Object) As String
+        Return Da(RegistryKeyOf(S(key), False) IsNot Nothing)
+    End Function
+
+    ''' <summary>"key\\name": "\\" parts the key from the value name.</summary>
+    Public Function Existkey(ByVal path As Object) As String
+        Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
+        Dim found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
+        Return Da(found IsNot Nothing AndAlso found.GetValue(parts(1)) IsNot Nothing)
+    End Function
+
+    Public Function Key(ByVal path As Object) As String
+        Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
+        Dim found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
+        If found Is Nothing Then Return ""
+        Return CStr(If(found.GetValue(parts(1)), ""))
+    End Function
+
+    ''' <summary>Writes the value; the kind "число" is a DWORD, any other a string.</summary>
+    Public Sub Createkey(ByVal path As Object, ByVal value As Object, ByVal kind As Object)
+        Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
+        If S(kind) = "число" Then
+            RegistryKeyOf(parts(0), True).SetValue(parts(1), N(value), Microsoft.Win32.RegistryValueKind.DWord)
+        Else
+            RegistryKeyOf(parts(0), True).SetValue(parts(1), S(value))
+        End If
+    End Sub
+#End Region
+
+#Region "_Показать сообщение and the file dialogs"
+    Private answer As DialogResult = DialogResult.None
+
+    ''' <summary>Buttons "ок", "ок отмена", "да нет", "да нет отмена"; icons by their Russian names.</summary>
+    Public Sub Showmessage(ByVal text As Object, ByVal buttons As Object, ByVal icon As Object, ByVal title As Object)
+        Dim kind As MessageBoxButtons = MessageBoxButtons.OK
+        Select Case LCase(S(buttons))
+            Case "ок отмена" : kind = MessageBoxButtons.OKCancel
+            Case "да нет" : kind = MessageBoxButtons.YesNo
+            Case "да нет отмена" : kind = MessageBoxButtons.YesNoCancel
+        End Select
+        Dim picture As MessageBoxIcon = MessageBoxIcon.None
+        Select Case LCase(S(icon))
+            Case "ошибка" : picture = MessageBoxIcon.Error
+            Case "вопросительное" : picture = MessageBoxIcon.Question
+            Case "внимание" : picture = MessageBoxIcon.Warning
+            Case "информационное" : picture = MessageBoxIcon.Information
+        End Select
+        answer = MessageBox.Show(S(text), S(title), kind, picture)
+    End Sub
+
+    Public ReadOnly Property Wasok As Object
+        Get
+            Return Da(answer = DialogResult.OK)
+        End Get
+    End Property
+
+    Public ReadOnly Property Wasyes As Object
+        Get
+            Return Da(answer = DialogResult.Yes)
+        End Get
+    End Property
+
+    ''' <summary>The last message's or dialog's answer was Cancel (a dialog: anything but OK).</summary>
+    Public ReadOnly Property Wascancel As Object
+        Get
+            If TypeOf o Is PoleznieObj Then Return Da(answer = DialogResult.Cancel)
+            Return Da(answer <> DialogResult.OK)
+        End Get
+    End Property
+
+    Public Property Initialdirectory As Object
+        Get
+            Return o.Dialog.InitialDirectory
+        End Get
+        Set(ByVal value As Object)
+            o.Dialog.InitialDirectory = FilePath(value)
+        End Set
+    End Property
+
+    Public Property Filter As Object
+        Get
+            Return o.Dialog.Filter
+        End Get
+        Set(ByVal value As Object)
+            o.Dialog.Filter = S(value)
+        End Set
+    End Property
+
+    Public Property Title As Object
+        Get
+            Return o.Dialog.Title
+        End Get
+        Set(ByVal value As Object)
+            o.Dialog.Title = S(value)
+        End Set
+    End Property
+
+    Public Property Filename As Object
+        Get
+            Return o.Dialog.FileName
+        End Get
+        Set(ByVal value As Object)
+            o.Dialog.FileName = S(value)
+        End Set
+    End Property
+
+    Public Sub Showdialog()
+        answer = o.Dialog.ShowDialog()
+    End Sub
+#End Region
+
+#Region "Lists"
+    ''' <summary>The list's lines, one item each.</summary>
+    Public Property Items As Object
+        Get
+            Return String.Join(vbCrLf, CType(o, ListBox).Items.Cast(Of Object).Select(Function(item) CStr(item)))
+        End Get
+        Set(ByVal value As Object)
+            o.Items.Clear()
+            For Each item As String In Lines(value)
+                If item <> "" Then o.Items.Add(item)
+            Next
+        End Set
+    End Property
+
+    Public ReadOnly Property Selecteditem As Object
+        Get
+            Return CStr(If(o.SelectedItem, ""))
+        End Get
+    End Property
+
+    Public Sub Itemsremove(ByVal item As Object)
+        o.Items.Remove(S(item))
+    End Sub
+
+    Public Sub Clear()
+        o.Items.Clear()
+    End Sub
+#End Region
+
+#Region "Tables"
+    ''' <summary>True while a load fills the table, so that RowsAdded inserts nothing then.</summary>
+    Public isSelecExecute As Boolean
+
+    Private ReadOnly Property Grid As DataGridView
+        Get
+            Return CType(o, DataGridView)
+        End Get
+    End Property
+
+    Private Function Cell(ByVal row As Object, ByVal column As Object) As DataGridViewCell
+        If N(row) < 0 OrElse N(row) >= Grid.Rows.Count OrElse N(column) < 0 OrElse N(column) >= Grid.Columns.Count Then Return Nothing
+        Return Grid.Rows(N(row)).Cells(N(column))
+    End Function
+
+    Public Property Itemvalue(ByVal row As Object, ByVal column As Object) As Object
+        Get
+            Dim found As DataGridViewCell = Cell(row, column)
+            If found Is Nothing Then Return ""
+            Return CStr(If(found.Value, ""))
+        End Get
+        Set(ByVal value As Object)
+            Dim found As DataGridViewCell = Cell(row, column)
+            If found IsNot Nothing Then found.Value = S(value)
+        End Set
+    End Property
+
+    ''' <summary>The rows, the new-row line included.</summary>
+    Public ReadOnly Property Rowscount As Object
+        Get
+            Return CStr(Grid.Rows.Count)
+        End Get
+    End Property
+
+    ''' <summary>The index of the last line (the new-row line): the number of filled rows.</summary>
+    Public Function Getlastrow(ByVal scope As Object) As String
+        Return CStr(Grid.Rows.Count - If(Grid.AllowUserToAddRows, 1, 0))
+    End Function
+
+    Public Function Getnextrow(ByVal row As Object, ByVal scope As Object) As String
+        Return CStr(N(row) + 1)
+    End Function
+
+    ''' <summary>The cells given as "c" or "0,1,2" of the row: "Да" when all are selected.</summary>
+    Public Property Itemselected(ByVal row As Object, ByVal columns As Object) As Object
+        Get
+            For Each column As String In S(columns).Split(","c)
+                Dim found As DataGridViewCell = Cell(row, column)
+                If found Is Nothing OrElse Not found.Selected Then Return "Нет"
+            Next
+            Return "Да"
+        End Get
+        Set(ByVal value As Object)
+            For Each column As String In S(columns).Split(","c)
+                Dim found As DataGridViewCell = Cell(row, column)
+                If found IsNot Nothing Then found.Selected = returnBoolean(Un(value))
+            Next
+        End Set
+    End Property
+
+    Private Function SelectedInOrder() As List(Of DataGridViewCell)
+        Return Grid.SelectedCells.Cast(Of DataGridViewCell).OrderBy(Function(c) c.RowIndex).ThenBy(Function(c) c.ColumnIndex).ToList()
+    End Function
+
+    ''' <summary>The selected cells' values joined by ","; set, the list is spread over them.</summary>
+    Public Property Selecteditemsvalue As Object
+        Get
+            Return String.Join(",", SelectedInOrder().Select(Function(c) CStr(If(c.Value, ""))))
+        End Get
+        Set(ByVal value As Object)
+            Dim values As String() = S(value).Split(","c)
+            Dim cells As List(Of DataGridViewCell) = SelectedInOrder()
+            For i As Integer = 0 To Math.Min(values.Length, cells.Count) - 1
+                cells(i).Value = values(i)
+            Next
+        End Set
+    End Property
+
+    ''' <summary>The selected row; set, that row alone is selected.</summary>
+    Public Property Selectedrows As Object
+        Get
+            Dim cells As List(Of DataGridViewCell) = SelectedInOrder()
+            If cells.Count > 0 Then Return CStr(cells(0).RowIndex)
+            If Grid.CurrentCell IsNot Nothing Then Return CStr(Grid.CurrentCell.RowIndex)
+            Return "0"
+        End Get
+        Set(ByVal value As Object)
+            If N(value) >= Grid.Rows.Count Then Return
+            Grid.ClearSelection()
+            Grid.Rows(N(value)).Selected = True
+        End Set
+    End Property
+
+    Public WriteOnly Property Selectionmode As Object
+        Set(ByVal value As Object)
+            If S(value) = "строки" Then Grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect Else Grid.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
+        End Set
+    End Property
+
+    Public Property Columnswidth(ByVal column As Object) As Object
+        Get
+            Return CStr(Grid.Columns(N(column)).Width)
+        End Get
+        Set(ByVal value As Object)
+            Grid.Columns(N(column)).Width = N(value)
+        End Set
+    End Property
+
+    Private Shared Function Texts(ByVal values As Object()) As Object()
+        Return values.Select(Function(v) CObj(S(v))).ToArray()
+    End Function
+
+    Public Sub Rowsadd(ByVal ParamArray values As Object())
+        Grid.Rows.Add(Texts(values))
+    End Sub
+
+    ''' <summary>Inserts the row at the index and selects it alone.</summary>
+    Public Sub Rowsinsert(ByVal row As Object, ByVal ParamArray values As Object())
+        Dim at As Integer = Math.Min(Math.Max(0, N(row)), CInt(Getlastrow("")))
+        Grid.Rows.Insert(at, Texts(values))
+        Grid.ClearSelection()
+        Grid.Rows(at).Selected = True
+    End Sub
+
+    Public Sub Rowsremove(ByVal row As Object)
+        If N(row) >= 0 AndAlso N(row) < CInt(Getlastrow("")) Then Grid.Rows.RemoveAt(N(row))
+    End Sub
+
+    Public Sub Cleartable()
+        Grid.Rows.Clear()
+    End Sub
+
+    ''' <summary>Selects the first cell from (row, column) on that holds the text.</summary>
+    Public Sub Searchwithselect(ByVal text As Object, ByVal ignoreCase As Object, ByVal selectIt As Object, ByVal row As Object, ByVal column As Object)
+        Dim compare As CompareMethod = If(returnBoolean(ignoreCase), CompareMethod.Text, CompareMethod.Binary)
+        For r As Integer = Math.Max(0, N(row)) To Grid.Rows.Count - 1
+            For c As Integer = If(r = N(row), Math.Max(0, N(column)), 0) To Grid.Columns.Count - 1
+                If InStr(CStr(If(Grid.Rows(r).Cells(c).Value, "")), S(text), compare) > 0 Then
+                    If returnBoolean(selectIt) Then
+                        Grid.ClearSelection()
+                        Grid.CurrentCell = Grid.Rows(r).Cells(c)
+                        Grid.Rows(r).Cells(c).Selected = True
+                    End If
+                    Return
+                End If
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The run-time's table file, the same plain text for every extension the dialogs offer: a
+    ''' line a row, its cells parted by tabs.
+    ''' </summary>
+    Public Sub Savetable(ByVal path As Object)
+        Dim rows As New List(Of String)
+        For r As Integer = 0 To CInt(Getlastrow("")) - 1
+            Dim row As Integer = r
+            rows.Add(String.Join(vbTab, Enumerable.Range(0, Grid.Columns.Count).Select(Function(c) CStr(Itemvalue(row, c)))))
+        Next
+        File.WriteAllLines(FilePath(path), rows, Encoding.UTF8)
+    End Sub
+
+    ''' <summary>Loads a table file; a file that can't be read leaves the table as it is.</summary>
+    Public Sub Opentable(ByVal path As Object)
+        If Existfile(path) = "Нет" Then Return
+        Fill(File.ReadAllLines(FilePath(path), Encoding.UTF8).Select(Function(l) CType(l.Split(vbTab(0)), Object())))
+    End Sub
+
+    Private Sub Fill(ByVal rows As IEnumerable(Of Object()))
+        isSelecExecute = True
+        Try
+            Grid.Rows.Clear()
+            For Each row As Object() In rows
+                Grid.Rows.Add(Texts(row))
+            Next
+        Finally
+            isSelecExecute = False
+        End Try
+    End Sub
+#End Region
+
+End Class
