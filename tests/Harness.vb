@@ -1,0 +1,54 @@
+' Brings the program's objects up once, as Sub Main does, and answers its message boxes and
+' dialogs for the tests.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Module Harness
+    Private started As Boolean
+
+    ''' <summary>Builds the windows and raises Created, once; the main window is shown.</summary>
+    Public Sub Up()
+        If started Then Return
+        started = True
+        IO.File.Delete(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "recent.ini"))
+        Start.Build()
+        Start.RaiseCreated()
+    End Sub
+
+    ''' <summary>The object of that unique name, as the handlers find it.</summary>
+    Public Function O(ByVal name As String) As Object
+        Return RunProj.GetObjFromUniqName(name)
+    End Function
+
+    Public Function DataPath(ByVal ParamArray parts As String()) As String
+        Return IO.Path.Combine({AppDomain.CurrentDomain.BaseDirectory, "Data"}.Concat(parts).ToArray())
+    End Function
+
+    ''' <summary>Runs the action, answering each modal window it opens with the next answer in turn.</summary>
+    Public Sub Answer(ByVal action As Action, ByVal ParamArray answers As DialogResult())
+        Dim pending As New Queue(Of DialogResult)(answers)
+        Dim answered As New List(Of Form)
+        Dim ticker As New Timer() With {.Interval = 50}
+        AddHandler ticker.Tick, Sub()
+                                    For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If open.Modal AndAlso Not answered.Contains(open) AndAlso pending.Count > 0 Then
+                                            answered.Add(open)
+                                            open.DialogResult = pending.Dequeue()
+                                        End If
+                                    Next
+                                End Sub
+        ticker.Start()
+        Try
+            action()
+        Finally
+            ticker.Dispose()
+        End Try
+        Assert.Empty(pending)
+    End Sub
+End Module
+
+Public Module Events
+    ''' <summary>Raises a control's event as WinForms does, through its protected On... method.</summary>
+    Public Sub Raise(ByVal target As Object, ByVal onMethod As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+End Module
