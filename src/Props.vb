@@ -650,7 +650,10 @@ Public Class Props
         Return Grid.SelectedCells.Cast(Of DataGridViewCell).OrderBy(Function(c) c.RowIndex).ThenBy(Function(c) c.ColumnIndex).ToList()
     End Function
 
-    ''' <summary>The selected cells' values joined by ","; set, the list is spread over them.</summary>
+    ''' <summary>
+    ''' The selected cells' values joined by ","; set, the list is spread over them, its last value
+    ''' on the last cell.
+    ''' </summary>
     Public Property Selecteditemsvalue As Object
         Get
             Return String.Join(",", SelectedInOrder().Select(Function(c) CStr(If(c.Value, ""))))
@@ -658,8 +661,9 @@ Public Class Props
         Set(ByVal value As Object)
             Dim values As String() = S(value).Split(","c)
             Dim cells As List(Of DataGridViewCell) = SelectedInOrder()
+            Dim skipped As Integer = Math.Max(0, cells.Count - values.Length)
             For i As Integer = 0 To Math.Min(values.Length, cells.Count) - 1
-                cells(i).Value = values(i)
+                cells(skipped + i).Value = values(i)
             Next
         End Set
     End Property
@@ -710,8 +714,13 @@ Public Class Props
         Grid.Rows(at).Selected = True
     End Sub
 
+    ''' <summary>Removes the row; the row that takes its place becomes the current one.</summary>
     Public Sub Rowsremove(ByVal row As Object)
-        If N(row) >= 0 AndAlso N(row) < CInt(Getlastrow("")) Then Grid.Rows.RemoveAt(N(row))
+        If N(row) < 0 OrElse N(row) >= CInt(Getlastrow("")) Then Return
+        Dim column As Integer = If(Grid.CurrentCell Is Nothing, 0, Grid.CurrentCell.ColumnIndex)
+        Grid.CurrentCell = Nothing
+        Grid.Rows.RemoveAt(N(row))
+        Grid.CurrentCell = Grid.Rows(Math.Min(N(row), Grid.Rows.Count - 1)).Cells(column)
     End Sub
 
     Public Sub Cleartable()

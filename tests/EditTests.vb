@@ -1,0 +1,51 @@
+Public Class EditTests
+    Private ReadOnly grid As DataGridView
+
+    Public Sub New()
+        Up()
+        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
+        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        grid = O("Окно1.Таблица1")
+    End Sub
+
+    Private Sub Edit(ByVal row As Integer, ByVal column As Integer, ByVal value As String)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        Assert.True(grid.BeginEdit(True))
+        grid.EditingControl.Text = value
+        grid.EndEdit()
+    End Sub
+
+    <Fact>
+    Public Sub EditingACellIsUndoneAndRedone()
+        grid.Rows(1).Cells(0).Value = "9"
+        Edit(1, 1, "Новый комментарий")
+        Assert.Equal("2", O("Окно1.Таблица1").Props.Itemvalue(1, 0))
+        Assert.Equal("Комментарий", O("Окно1.ПамятьТип").Props.Value)
+        Dim undo As ToolStripItem = O("Окно1.Инструмент Отмена"), redo As ToolStripItem = O("Окно1.Инструмент Вперед")
+        Assert.True(undo.Enabled And redo.Enabled)
+        undo.PerformClick()
+        Assert.Equal("Запретить редактор реестра", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
+        redo.PerformClick()
+        Assert.Equal("Новый комментарий", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub ADeletedRowIsPutBackAndAllRowsDelete()
+        Dim row1 As String = String.Join(",", Enumerable.Range(0, 6).Select(Function(c) grid.Rows(1).Cells(c).Value))
+        grid.CurrentCell = grid.Rows(1).Cells(2)
+        CType(O("Окно1.Всплывающее меню Список СтрокаDell"), ToolStripItem).PerformClick()
+        Assert.Equal("2", O("Окно1.Таблица1").Props.Getlastrow(""))
+        Assert.Equal("Да", O("Окно1.Инструмент Отмена").Props.Enabled)
+        CType(O("Окно1.Инструмент Отмена"), ToolStripItem).PerformClick()
+        Assert.Equal("3", O("Окно1.Таблица1").Props.Getlastrow(""))
+        Assert.Equal(row1, String.Join(",", Enumerable.Range(0, 6).Select(Function(c) grid.Rows(1).Cells(c).Value)))
+
+        CType(O("Окно1.Меню1 Настройки Вид"), ToolStripMenuItem).PerformClick()
+        grid.CurrentCell = grid.Rows(0).Cells(2)
+        CType(O("Окно1.Всплывающее меню Список СтрокаDell"), ToolStripItem).PerformClick()
+        Assert.Equal("Нет", O("Окно1.Инструмент Отмена").Props.Enabled)
+        CType(O("Окно1.Меню1 Настройки Вид"), ToolStripMenuItem).PerformClick()
+        CType(O("Окно1.Всплывающее меню Список УдлВсе"), ToolStripItem).PerformClick()
+        Assert.Equal("0", O("Окно1.Таблица1").Props.Getlastrow(""))
+    End Sub
+End Class
