@@ -46,7 +46,9 @@ Public Class WindowTests
         Assert.Equal("Нет", O("Окно1.Список1").Props.Enabled)
 
         CodeAlg.Окно10Окно10.Width = 1000
-        Assert.NotEqual("700", O("Окно1.Таблица1").Props.Columnswidth(5))
+        O("Окно1.Таблица1").Props.Columnswidth(5) = 100
+        CodeAlg.Окно10Окно10.Width = 1020
+        Assert.Equal("100", O("Окно1.Таблица1").Props.Columnswidth(5))
         CodeAlg.Окно10Окно10.Width = 1100
         Assert.Equal("700", O("Окно1.Таблица1").Props.Columnswidth(5))
         CodeAlg.Окно10Окно10.Width = 1000

@@ -1,0 +1,64 @@
+Public Class ResultsTests
+    Private ReadOnly grid As DataGridView, results As DataGridView
+
+    Public Sub New()
+        Up()
+        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
+        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        grid = O("Окно1.Таблица1")
+        results = O("Окно3.Таблица2")
+    End Sub
+
+    Private Sub Click(ByVal name As String)
+        CType(O(name), ToolStripItem).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub RowsGoToTheResultsWindowAndBack()
+        grid.CurrentCell = grid.Rows(2).Cells(1)
+        Click("Окно1.Всплывающее меню Список КопЗапрос")
+        Assert.True(CodeAlg.Окно30Окно30.Visible)
+        Assert.Equal(150, CodeAlg.Окно30Окно30.Left)
+        Assert.Equal("1", O("Окно3.Таблица2").Props.Getlastrow(""))
+        Assert.Equal("DisableTaskMgr", O("Окно3.Таблица2").Props.Itemvalue(0, 3))
+        Click("Окно1.Всплывающее меню Список КопВсе")
+        Assert.Equal("3", O("Окно3.Таблица2").Props.Getlastrow(""))
+
+        results.Rows(1).Cells(3).Value = "@"
+        O("Окно3.Таблица2").Props.Selectedrows = "1"
+        Click("Окно3.Меню1 Копировать")
+        Assert.Equal("4", O("Окно1.Таблица1").Props.Getlastrow(""))
+        Assert.Equal({"4", "Запретить редактор реестра", "", ""}, {0, 1, 3, 5}.Select(Function(c) CStr(O("Окно1.Таблица1").Props.Itemvalue(3, c))))
+        Click("Окно3.Меню1 КопВсе")
+        Assert.Equal("7", O("Окно1.Таблица1").Props.Getlastrow(""))
+        Assert.Equal("", O("Окно1.Таблица1").Props.Itemvalue(5, 3))
+        Assert.Equal("NoDriveTypeAutoRun", O("Окно1.Таблица1").Props.Itemvalue(4, 3))
+        Click("Окно3.Меню1 Удалить")
+        Assert.Equal("2", O("Окно3.Таблица2").Props.Getlastrow(""))
+        Assert.Equal("DisableTaskMgr", O("Окно3.Таблица2").Props.Itemvalue(1, 3))
+
+        CType(O("Окно3.Галочка1"), CheckBox).Checked = True
+        Assert.True(CodeAlg.Окно30Окно30.TopMost)
+        CType(O("Окно3.Галочка1"), CheckBox).Checked = False
+        Assert.False(CodeAlg.Окно30Окно30.TopMost)
+        CodeAlg.Окно10Окно10.Width = 1100
+        grid.Columns(5).Width = 100
+        CodeAlg.Окно30Окно30.Width += 10
+        Assert.Equal(700, grid.Columns(5).Width)
+        CodeAlg.Окно10Окно10.Width = 1000
+        CodeAlg.Окно30Окно30.Close()
+        Assert.False(CodeAlg.Окно30Окно30.Visible)
+        Assert.Equal("0", O("Окно3.Таблица2").Props.Getlastrow(""))
+    End Sub
+
+    <Fact>
+    Public Sub SearchSelectsTheCellThatHoldsTheText()
+        O("Окно1.ТекстЗапросов").Props.Text = "диспетчер"
+        CType(O("Окно1.КнопкаВывод"), Button).PerformClick()
+        Assert.Equal({2, 1}, {grid.CurrentCell.RowIndex, grid.CurrentCell.ColumnIndex})
+        Assert.True(grid.CurrentCell.Selected)
+        O("Окно1.ТекстЗапросов").Props.Text = ""
+        CType(O("Окно1.КнопкаВывод"), Button).PerformClick()
+        Assert.Equal("Ничто", O("Окно1.ТекстЗапросов").Props.Text)
+    End Sub
+End Class
