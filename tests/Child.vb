@@ -4,7 +4,7 @@ Public Module Child
     Public Sub Main(ByVal args As String())
         Start.Build()
         Start.RaiseCreated()
-        Console.WriteLine(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text)
+        Console.WriteLine(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text & "|" & RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text & "|" & RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image)
         If args.Length > 1 AndAlso args(0) = "close" Then
             CType(GetType(CodeAlg).GetProperty(args(1)).GetValue(Nothing, Nothing), Button).PerformClick()
             CodeAlg.Окно10Меню1_Файл_Выход0_Click(Nothing, EventArgs.Empty)

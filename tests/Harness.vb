@@ -32,7 +32,7 @@ Public Module Harness
                                     For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
                                         If open.Modal AndAlso Not answered.Contains(open) AndAlso pending.Count > 0 Then
                                             answered.Add(open)
-                                            open.DialogResult = pending.Dequeue()
+                                            Press(open, pending.Dequeue())
                                         End If
                                     Next
                                 End Sub
@@ -44,6 +44,18 @@ Public Module Harness
         End Try
         Assert.Empty(pending)
     End Sub
+
+    ''' <summary>Presses the window's button for the answer, or its accept button for OK.</summary>
+    Private Sub Press(ByVal window As Form, ByVal result As DialogResult)
+        Dim buttons = Descendants(window).OfType(Of Button)()
+        Dim wanted As Button = If(buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = result.ToString()), buttons.FirstOrDefault(Function(b) b.DialogResult = result))
+        If wanted Is Nothing AndAlso result = DialogResult.OK Then wanted = TryCast(window.AcceptButton, Button)
+        If wanted IsNot Nothing Then wanted.PerformClick() Else window.DialogResult = result
+    End Sub
+
+    Private Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Descendants(c)))
+    End Function
 End Module
 
 Public Module Events

@@ -1,0 +1,100 @@
+Public Class FileTests
+    Private ReadOnly grid As DataGridView
+
+    Public Sub New()
+        Up()
+        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
+        grid = O("Окно1.Таблица1")
+    End Sub
+
+    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
+        Answer(Sub() CType(O(name), ToolStripItem).PerformClick(), answers)
+    End Sub
+
+    <Fact>
+    Public Sub ANewTableIsMadeFromTheTemplateAfterTheSavePrompt()
+        CType(O("Окно1.КнопкаТест"), Button).PerformClick()
+        grid.Rows(0).Cells(1).Value = "changed"
+        Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.Cancel)
+        Assert.False(CodeAlg.Окно20Окно20.Visible)
+        Click("Окно1.Меню1 Файл Создать", DialogResult.No)
+        Assert.True(CodeAlg.Окно20Окно20.Visible)
+        Assert.Equal("1", IO.File.ReadAllLines(DataPath("rtf", "test.rtf"))(0).Split(vbTab(0))(0))
+        CType(O("Окно2.КнопкаОтмена"), Button).PerformClick()
+        Assert.False(CodeAlg.Окно20Окно20.Visible)
+
+        Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.No)
+        O("Окно2.ТекстИмя").Props.Text = "scratch"
+        CType(O("Окно2.КнопкаИмя"), Button).PerformClick()
+        Assert.False(CodeAlg.Окно20Окно20.Visible)
+        Assert.Equal("Таблица - scratch.rtf", O("Окно1.Окно1").Props.Text)
+        Assert.Equal("scratch", O("Окно1.НадписьТаблицы").Props.Text)
+        Assert.Equal("0", O("Окно1.Таблица1").Props.Getlastrow(""))
+        O("Окно1.Таблица1").Props.Rowsadd("1", "a", "HKEY_CURRENT_USER\Software\Keyroll", "b", "SZ", "c")
+        Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.Yes)
+        Assert.Equal({"1" & vbTab & "a" & vbTab & "HKEY_CURRENT_USER\Software\Keyroll" & vbTab & "b" & vbTab & "SZ" & vbTab & "c"}, IO.File.ReadAllLines(DataPath("rtf", "scratch.rtf")))
+        CType(O("Окно2.КнопкаОтмена"), Button).PerformClick()
+        IO.File.Delete(DataPath("rtf", "scratch.rtf"))
+    End Sub
+
+    <Fact>
+    Public Sub ATableOpensThroughTheDialog()
+        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        grid.Rows(0).Cells(1).Value = "changed"
+        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "test.rtf")
+        Click("Окно1.Меню1 Файл Открыть", DialogResult.No, DialogResult.OK)
+        Assert.Equal("Таблица - test.rtf", O("Окно1.Окно1").Props.Text)
+        Assert.Equal("Data\ico\tablica2.png", O("Окно1.НадписьТаблицы").Props.Image)
+        Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+
+    End Sub
+
+    <Fact>
+    Public Sub TablesSaveUnderTheirTitleOrThroughTheDialog()
+        IO.File.Copy(DataPath("rtf", "test.rtf"), DataPath("rtf", "scratch2.rtf"), True)
+        O("Окно1.Таблица1").Props.Opentable(DataPath("rtf", "scratch2.rtf"))
+        O("Окно1.Окно1").Props.Text = "Таблица - scratch2.rtf"
+        grid.Rows(0).Cells(1).Value = "saved"
+        Click("Окно1.Инструмент СохранитьТаблицу")
+        Assert.Contains("saved", IO.File.ReadAllText(DataPath("rtf", "scratch2.rtf")))
+
+        IO.File.Delete(DataPath("rtf", "scratch3"))
+        O("Окно1.Окно1").Props.Text = "Таблица - scratch3"
+        Click("Окно1.Меню1 Файл Сохранить", DialogResult.OK)
+        Assert.Equal("Таблица - scratch3", O("Окно1.Окно1").Props.Text)
+        Assert.Equal(IO.File.ReadAllText(DataPath("rtf", "scratch2.rtf")), IO.File.ReadAllText(DataPath("rtf", "scratch3")))
+        IO.File.Delete(DataPath("rtf", "scratch2.rtf"))
+        IO.File.Delete(DataPath("rtf", "scratch3"))
+    End Sub
+
+    <Fact>
+    Public Sub ClosingWritesTheRecentTableAndTheNextStartReopensIt()
+        Dim child As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tests.exe")
+        Dim run = Function(args As String)
+                      Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & child & """ " & args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                      Dim printed As String = p.StandardOutput.ReadToEnd()
+                      p.WaitForExit()
+                      Return printed.Trim()
+                  End Function
+        run("close Окно10КнопкаСтол0")
+        Assert.StartsWith(DataPath("rtf", "rabochij_stol.rtf") & "; ; Рабочий стол; Data\ico\stol.png", IO.File.ReadAllText(DataPath("recent.ini"), Text.Encoding.GetEncoding(866)))
+        Assert.Equal("Таблица - rabochij_stol.rtf|Рабочий стол|Data\ico\stol.png", run(""))
+        Assert.False(IO.File.Exists(DataPath("recent.ini")))
+    End Sub
+
+    <Fact>
+    Public Sub HistoryLoadsOnFocusAndIsCopiedAndDeleted()
+        IO.File.WriteAllText(DataPath("histor.log"), "Добавлен; a. 1," & vbCrLf & "Удален раздел; b. 2," & vbCrLf)
+        Dim list As ListBox = O("Окно1.Большой список1")
+        Raise(list, "OnGotFocus", EventArgs.Empty)
+        Assert.Equal(2, list.Items.Count)
+        list.SelectedIndex = 1
+        Assert.Equal("Удален раздел; b. 2,", O("Окно1.ТекстПуть").Props.Text)
+        Click("Окно1.Меню Копировать")
+        Assert.Equal("Удален раздел; b. 2,", Clipboard.GetText())
+        Click("Окно1.Меню Удалить")
+        Assert.Equal({"Добавлен; a. 1,"}, IO.File.ReadAllLines(DataPath("histor.log")))
+        Click("Окно1.Меню УдалитьВсе")
+        Assert.Equal("", IO.File.ReadAllText(DataPath("histor.log")))
+    End Sub
+End Class
