@@ -46,7 +46,7 @@ Partial Module CodeAlg
 
         s.Zavershit()
     End Sub
-    Sub Окно10НадписьАдмин0_Created(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10НадписьАдмин0.Created
+    Sub Окно10НадписьАдмин0_Created(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10НадписьАдмин0.Created, Окно10Меню1_Настройки_Админ0.Click, Окно10Меню1_Настройки_Админ0.MouseEnter
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Окно10НадписьАдмин0.MyObj, e, Nothing, "Создание")
 

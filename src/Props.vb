@@ -428,24 +428,6 @@ Public Class Props
 #End Region
 
 #Region "_Реестр"
-    ''' <summary>"HKCU\Software\x" is the key Software\x of HKEY_CURRENT_USER.</summary>
-    Public Shared Function RegistryKeyOf(ByVal path As String, ByVal writable As Boolean) As Microsoft.Win32.RegistryKey
-        Dim root As String = path.Split("\"c)(0)
-        Dim rest As String = If(path.Contains("\"), path.Substring(root.Length + 1), "")
-        Dim hive As Microsoft.Win32.RegistryKey
-        Select Case UCase(root)
-            Case "HKEY_CURRENT_USER", "HKCU" : hive = Microsoft.Win32.Registry.CurrentUser
-            Case "HKEY_LOCAL_MACHINE", "HKLM" : hive = Microsoft.Win32.Registry.LocalMachine
-            Case "HKEY_CLASSES_ROOT", "HKCR" : hive = Microsoft.Win32.Registry.ClassesRoot
-            Case "HKEY_USERS", "HKU" : hive = Microsoft.Win32.Registry.Users
-            Case "HKEY_CURRENT_CONFIG", "HKCC" : hive = Microsoft.Win32.Registry.CurrentConfig
-            Case Else : Return Nothing
-        End Select
-        If rest = "" Then Return hive
-        If writable Then Return hive.CreateSubKey(rest)
-        Return hive.OpenSubKey(rest)
-    End Function
-
     Public Function Existsubkey(ByVal key As Object) As String
         Return Da(RegistryKeyOf(S(key), False) IsNot Nothing)
     End Function
