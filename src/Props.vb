@@ -381,7 +381,7 @@ Public Class Props
     ''' </summary>
     Public Function Runwithresult(ByVal program As Object, ByVal arguments As Object, ByVal encoding As Object) As String
         Dim input As String() = Lines(program)
-        Dim start As New ProcessStartInfo(input(0), S(arguments)) With {
+        Dim start As New ProcessStartInfo(input(0), CommandLine(arguments)) With {
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True,
             .RedirectStandardError = True, .StandardOutputEncoding = Enc(encoding), .StandardErrorEncoding = Enc(encoding)}
         Using running As Process = Process.Start(start)
@@ -396,9 +396,39 @@ Public Class Props
         End Using
     End Function
 
+    ''' <summary>
+    ''' The arguments as the handlers write them, for Windows, where a backslash is a plain character
+    ''' ("\"" aside). Mono reads an argument line by the shell's rules instead, so there each argument
+    ''' is quoted again for those.
+    ''' </summary>
+    Private Shared Function CommandLine(ByVal arguments As Object) As String
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return S(arguments)
+        Dim parts As New List(Of String), part As New StringBuilder(), quoted As Boolean = False, started As Boolean = False
+        Dim line As String = S(arguments)
+        For i As Integer = 0 To line.Length - 1
+            If line(i) = "\"c AndAlso i + 1 < line.Length AndAlso line(i + 1) = """"c Then
+                part.Append(""""c)
+                i += 1
+                started = True
+            ElseIf line(i) = """"c Then
+                quoted = Not quoted
+                started = True
+            ElseIf Char.IsWhiteSpace(line(i)) AndAlso Not quoted Then
+                If started Then parts.Add(part.ToString())
+                part.Clear()
+                started = False
+            Else
+                part.Append(line(i))
+                started = True
+            End If
+        Next
+        If started Then parts.Add(part.ToString())
+        Return String.Join(" ", parts.Select(Function(p) """" & p.Replace("\", "\\").Replace("""", "\""").Replace("$", "\$").Replace("`", "\`") & """"))
+    End Function
+
     ''' <summary>Starts a program and returns at once.</summary>
     Public Sub Run(ByVal program As Object, ByVal arguments As Object)
-        Process.Start(New ProcessStartInfo(S(program), S(arguments)) With {.UseShellExecute = False})
+        Process.Start(New ProcessStartInfo(S(program), CommandLine(arguments)) With {.UseShellExecute = False})
     End Sub
 
     Public Sub Restart()

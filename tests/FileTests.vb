@@ -69,16 +69,9 @@ Public Class FileTests
 
     <Fact>
     Public Sub ClosingWritesTheRecentTableAndTheNextStartReopensIt()
-        Dim child As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tests.exe")
-        Dim run = Function(args As String)
-                      Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & child & """ " & args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                      Dim printed As String = p.StandardOutput.ReadToEnd()
-                      p.WaitForExit()
-                      Return printed.Trim()
-                  End Function
-        run("close Окно10КнопкаСтол0")
+        RunChild("Окно10КнопкаСтол0 Окно10Меню1_Файл_Выход0")
         Assert.StartsWith(DataPath("rtf", "rabochij_stol.rtf") & "; ; Рабочий стол; Data\ico\stol.png", IO.File.ReadAllText(DataPath("recent.ini"), Text.Encoding.GetEncoding(866)))
-        Assert.Equal("Таблица - rabochij_stol.rtf|Рабочий стол|Data\ico\stol.png", run(""))
+        Assert.Equal("Таблица - rabochij_stol.rtf|Рабочий стол|Data\ico\stol.png", RunChild("").Split({vbLf}, StringSplitOptions.None)(0).Trim())
         Assert.False(IO.File.Exists(DataPath("recent.ini")))
     End Sub
 

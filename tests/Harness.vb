@@ -23,6 +23,16 @@ Public Module Harness
         Return IO.Path.Combine({AppDomain.CurrentDomain.BaseDirectory, "Data"}.Concat(parts).ToArray())
     End Function
 
+    ''' <summary>Runs the program in a process of its own (module Child); returns what it and the programs it started printed.</summary>
+    Public Function RunChild(ByVal clicks As String) As String
+        Dim child As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tests.exe")
+        Using running As Process = Process.Start(New ProcessStartInfo("mono", """" & child & """ " & clicks) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.GetEncoding(866)})
+            Dim printed As String = running.StandardOutput.ReadToEnd()
+            running.WaitForExit()
+            Return printed
+        End Using
+    End Function
+
     ''' <summary>Runs the action, answering each modal window it opens with the next answer in turn.</summary>
     Public Sub Answer(ByVal action As Action, ByVal ParamArray answers As DialogResult())
         Dim pending As New Queue(Of DialogResult)(answers)

@@ -1,0 +1,127 @@
+Public Class RegistryTests
+    Private Const Key As String = "HKEY_CURRENT_USER\Software\KeyrollTest"
+    Private ReadOnly grid As DataGridView
+
+    Public Sub New()
+        Up()
+        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
+        grid = O("Окно1.Таблица1")
+        Reg("delete " & Key & " /f")
+        O("Окно1.Таблица1").Props.Cleartable()
+    End Sub
+
+    ''' <summary>A table of the rows given (key, name, type, value), the first one current.</summary>
+    Private Sub Rows(ParamArray rows As String()())
+        For Each row As String() In rows
+            O("Окно1.Таблица1").Props.Rowsadd({"1", "Проверка"}.Concat(row).ToArray())
+        Next
+        grid.CurrentCell = grid.Rows(0).Cells(1)
+    End Sub
+
+    ''' <summary>What reg prints for the arguments: the registry is read and written through reg, as the program does.</summary>
+    Private Function Reg(ByVal arguments As String) As String
+        Return O("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
+    End Function
+
+    ''' <summary>The data of the value as reg query prints it, or "" when there is none.</summary>
+    Private Function Value(ByVal path As String, ByVal name As String) As String
+        Dim line As String = Reg("query """ & path & """ " & If(name = "", "/ve", "/v """ & name & """")).Split(vbLf(0)).FirstOrDefault(Function(l) l.Contains("    REG_"))
+        Return If(line Is Nothing, "", line.Substring(line.LastIndexOf("    ") + 4).Trim())
+    End Function
+
+    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
+        Answer(Sub() CType(O("Окно1.Всплывающее меню Список " & name), ToolStripItem).PerformClick(), answers)
+    End Sub
+
+    <Fact>
+    Public Sub TheRightsCheckRunsAtStartAndOnAdminClickAndHover()
+        Dim admin As ToolStripMenuItem = O("Окно1.Меню1 Настройки Админ")
+        Dim expected As String = If(Environment.UserName = "root", "Администратор", "Пользователь")
+        Assert.Equal(expected, O("Окно1.НадписьАдмин").Props.Text)
+        O("Окно1.НадписьАдмин").Props.Text = ""
+        admin.PerformClick()
+        Assert.Equal(expected, O("Окно1.НадписьАдмин").Props.Text)
+        O("Окно1.НадписьАдмин").Props.Text = ""
+        Raise(admin, "OnMouseEnter", EventArgs.Empty)
+        Assert.Equal(expected, O("Окно1.НадписьАдмин").Props.Text)
+        Assert.Equal(Environment.UserName = "root", admin.Checked And CType(O("Окно1.Меню1 Настройки Реестр"), ToolStripItem).Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ARowIsReadFromTheRegistryByHeaderClickOrEnter()
+        Reg("add " & Key & " /v Имя /t REG_DWORD /d 7")
+        Reg("add " & Key & " /ve /d ""по умолчанию""")
+        Rows({Key, "Имя", "", ""}, {Key, "", "", ""}, {Key & "\Missing", "x", "", ""})
+        Raise(grid, "OnRowHeaderMouseClick", New DataGridViewCellMouseEventArgs(-1, 0, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+        Assert.Equal({"DWORD", "0x7"}, {O("Окно1.Таблица1").Props.Itemvalue(0, 4), O("Окно1.Таблица1").Props.Itemvalue(0, 5)})
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Equal({"SZ", "по умолчанию"}, {O("Окно1.Таблица1").Props.Itemvalue(1, 4), O("Окно1.Таблица1").Props.Itemvalue(1, 5)})
+
+        grid.CurrentCell = grid.Rows(2).Cells(1)
+        Answer(Sub() Raise(grid, "OnRowHeaderMouseClick", New DataGridViewCellMouseEventArgs(-1, 2, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))), DialogResult.OK)
+        Assert.StartsWith("Ошибка: Не удается найти", O("Окно1.ТекстДаные").Props.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RowsAreWrittenToTheRegistryAndLogged()
+        IO.File.Delete(DataPath("histor.log"))
+        Rows({Key, "", "", ""}, {Key, "Параметр", "DWORD", "12"}, {Key, "", "SZ", "умолчание"})
+        Click("Изменение", DialogResult.OK, DialogResult.OK)
+        Assert.DoesNotContain("Ошибка", Reg("query " & Key))
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        Click("Изменение", DialogResult.OK, DialogResult.OK)
+        Assert.Equal("0xc", Value(Key, "Параметр"))
+        grid.CurrentCell = grid.Rows(2).Cells(1)
+        O("Окно1.ТекстПуть").Props.Text = Key
+        Click("Изменение", DialogResult.OK, DialogResult.OK)
+        Assert.Equal("умолчание", Value(Key, ""))
+        Dim log As String() = IO.File.ReadAllLines(DataPath("histor.log"))
+        Assert.Equal(3, log.Length)
+        Assert.All(log, Sub(line) Assert.StartsWith("Добавлен; ", line))
+        Click("Изменение", DialogResult.Cancel)
+        Assert.Equal(3, IO.File.ReadAllLines(DataPath("histor.log")).Length)
+    End Sub
+
+    <Fact>
+    Public Sub AValueAndAKeyAreDeletedAfterAQuestion()
+        IO.File.Delete(DataPath("histor.log"))
+        Reg("add " & Key & " /v Параметр /d 1")
+        Rows({Key, "Параметр", "SZ", "1"})
+        Click("УдалитьПараметр", DialogResult.No)
+        Assert.Equal("1", Value(Key, "Параметр"))
+        Click("УдалитьПараметр", DialogResult.Yes, DialogResult.OK)
+        Assert.Equal("", Value(Key, "Параметр"))
+        Click("УдалитьРаздел", DialogResult.Yes, DialogResult.OK)
+        Assert.StartsWith("Ошибка", Reg("query " & Key))
+        Dim log As String() = IO.File.ReadAllLines(DataPath("histor.log"))
+        Assert.StartsWith("Удален параметр; ", log(0))
+        Assert.StartsWith("Удален раздел; ", log(1))
+    End Sub
+
+    <Fact>
+    Public Sub TheRegistryItemOpensTheEditorAtTheRowsKey()
+        Rows({"HKCU\Software\KeyrollTest", "", "", ""})
+        Click("Реестр")
+        Assert.Equal("Компьютер\HKEY_CURRENT_USER\Software\KeyrollTest", Value("HKCU\Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "LastKey"))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsRegistryRestartAndHelpStartTheirPrograms()
+        Const policies As String = "HKCU\Software\Microsoft\Windows\CurrentVersion\Policies\"
+        Reg("add " & policies & "system /v DisableRegistryTools /t REG_DWORD /d 1")
+        Reg("add " & policies & "Explorer /v RestrictRun /t REG_DWORD /d 1")
+        Dim printed As String = RunChild("Окно10Меню1_Настройки_Реестр0 Окно10Меню1_Файл_Перезагрузка0:Cancel Окно10Меню1_Файл_Перезагрузка0:OK Окно10Меню1_Помощь_Подробно0")
+        Assert.Equal({"0x0", "0x1"}, {Value(policies & "system", "DisableRegistryTools"), Value(policies & "Explorer", "RestrictRun")})
+        Assert.Contains("regedit.exe " & vbLf, printed)
+        Assert.Single(printed.Split(vbLf(0)).Where(Function(l) l = "shutdown.exe /r /t 0"))
+        Assert.Contains("explorer.exe http://www.vendor.example/index/keyroll_3/0-36", printed)
+
+        printed = RunChild("Окно10Меню1_Настройки_Реестр0 Окно10Меню1_Помощь_Напроект0 Окно10Меню1_Помощь_База0")
+        Assert.Equal("0x0", Value(policies & "Explorer", "RestrictRun"))
+        Assert.Contains("regedit.exe " & vbLf, printed)
+        Assert.Contains("explorer.exe http://yasobe.ru/na/keyroll#form_submit", printed)
+        Assert.Contains("explorer.exe http://www.vendor.example/index/keyroll_baza_dannykh_reestra/0-37", printed)
+    End Sub
+End Class
