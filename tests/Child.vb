@@ -1,6 +1,7 @@
 ' The program run in a process of its own, for the jobs that end it or start other programs:
 ' after the start it prints the title, caption and icon, then clicks each object named in the
-' arguments in turn ("Окно10Меню1_Файл_Выход0"), answering its messages as "name:OK:Cancel" says.
+' arguments in turn ("Окно10Меню1_Файл_Выход0"), answering its messages as "name:OK:Cancel" says, or
+' raises its event ("Program0Ссылка10.OnLinkClicked", "name.OnLinkClicked=link").
 Public Module Child
     Public Sub Main(ByVal args As String())
         Console.OutputEncoding = Text.Encoding.GetEncoding(866)
@@ -9,6 +10,13 @@ Public Module Child
         Console.WriteLine(O("Окно1.Окно1").Props.Text & "|" & O("Окно1.НадписьТаблицы").Props.Text & "|" & O("Окно1.НадписьТаблицы").Props.Image)
         For Each click As String In args
             Dim parts As String() = click.Split(":"c)
+            If parts(0).Contains(".") Then
+                Dim raised As Object = GetType(CodeAlg).GetProperty(parts(0).Split("."c)(0)).GetValue(Nothing, Nothing)
+                Dim method As String = parts(0).Split("."c, "="c)(1)
+                Dim argsType As Type = raised.GetType().GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).First(Function(m) m.Name = method).GetParameters()(0).ParameterType
+                Raise(raised, method, If(argsType Is GetType(LinkLabelLinkClickedEventArgs), New LinkLabelLinkClickedEventArgs(New LinkLabel.Link()), Activator.CreateInstance(argsType, click.Substring(click.IndexOf("="c) + 1))))
+                Continue For
+            End If
             Dim target As Object = GetType(CodeAlg).GetProperty(parts(0)).GetValue(Nothing, Nothing)
             Answer(Sub() target.PerformClick(), parts.Skip(1).Select(Function(a) CType([Enum].Parse(GetType(DialogResult), a), DialogResult)).ToArray())
         Next
