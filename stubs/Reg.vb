@@ -92,19 +92,23 @@ Public Module Reg
         Return 0
     End Function
 
+    ''' <summary>Writes the key, and the value the options give; data that doesn't fit the type writes nothing.</summary>
     Private Function Add(ByVal path As String, ByVal options As Dictionary(Of String, String)) As Integer
-        Dim key As RegistryKey = RegistryKeyOf(path, True)
         Dim name As String = ValueName(options)
-        If name Is Nothing Then Return 0
+        If name Is Nothing Then
+            RegistryKeyOf(path, True)
+            Return 0
+        End If
         Dim kind As RegistryValueKind = ParseKind(If(options.ContainsKey("/t"), options("/t"), "REG_SZ"))
         Dim data As String = If(options.ContainsKey("/d"), options("/d"), "")
+        Dim value As Object = data
         Select Case kind
-            Case RegistryValueKind.DWord : key.SetValue(name, BitConverter.ToInt32(BitConverter.GetBytes(CUInt(Number(data))), 0), kind)
-            Case RegistryValueKind.QWord : key.SetValue(name, CLng(Number(data)), kind)
-            Case RegistryValueKind.Binary : key.SetValue(name, Enumerable.Range(0, data.Length \ 2).Select(Function(i) Convert.ToByte(data.Substring(2 * i, 2), 16)).ToArray(), kind)
-            Case RegistryValueKind.MultiString : key.SetValue(name, data.Split(New String() {"\0"}, StringSplitOptions.None), kind)
-            Case Else : key.SetValue(name, data, kind)
+            Case RegistryValueKind.DWord : value = BitConverter.ToInt32(BitConverter.GetBytes(CUInt(Number(data))), 0)
+            Case RegistryValueKind.QWord : value = CLng(Number(data))
+            Case RegistryValueKind.Binary : value = Enumerable.Range(0, data.Length \ 2).Select(Function(i) Convert.ToByte(data.Substring(2 * i, 2), 16)).ToArray()
+            Case RegistryValueKind.MultiString : value = data.Split(New String() {"\0"}, StringSplitOptions.None)
         End Select
+        RegistryKeyOf(path, True).SetValue(name, value, kind)
         Return 0
     End Function
 

@@ -1,0 +1,132 @@
+Public Class TweakTests
+    Private Const Key As String = "HKEY_CURRENT_USER\Software\KeyrollTest"
+    Private ReadOnly grid As DataGridView
+
+    Public Sub New()
+        Up()
+        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
+        grid = O("Окно1.Таблица1")
+        Reg("delete " & Key & " /f")
+        O("Окно1.Таблица1").Props.Cleartable()
+    End Sub
+
+    Private Function Reg(ByVal arguments As String) As String
+        Return O("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
+    End Function
+
+    Private Sub Rows(ParamArray rows As String()())
+        For Each row As String() In rows
+            O("Окно1.Таблица1").Props.Rowsadd({CStr(grid.Rows.Count), "Проверка"}.Concat(row).ToArray())
+        Next
+        grid.CurrentCell = grid.Rows(0).Cells(1)
+    End Sub
+
+    ''' <summary>Runs the action and returns the files it left in the folder of Data, deleting them.</summary>
+    Private Function NewFiles(ByVal folder As String, ByVal action As Action) As String()
+        Dim before As String() = IO.Directory.GetFiles(DataPath(folder))
+        action()
+        Dim made As String() = IO.Directory.GetFiles(DataPath(folder)).Except(before).ToArray()
+        Dim texts As String() = made.Select(Function(f) IO.File.ReadAllText(f)).ToArray()
+        Array.ForEach(made, AddressOf IO.File.Delete)
+        Return texts
+    End Function
+
+    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
+        Answer(Sub() CType(O("Окно1." & name), ToolStripItem).PerformClick(), answers)
+    End Sub
+
+    <Fact>
+    Public Sub ARowBecomesATweakFileAndImportsBack()
+        Rows({Key, "Имя", "SZ", "значение"}, {Key, "", "SZ", "по умолчанию"}, {Key, "Число", "DWORD", "abc"})
+        Dim files As String() = NewFiles("tvik", Sub() Click("ИнструментТвик", DialogResult.OK))
+        Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Имя""=""значение""", Assert.Single(files))
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        Assert.EndsWith("[" & Key & "]" & vbCrLf & "@=""по умолчанию""", Assert.Single(NewFiles("tvik", Sub() Click("ИнструментТвик", DialogResult.OK))))
+        grid.CurrentCell = grid.Rows(2).Cells(1)
+        Assert.Empty(NewFiles("tvik", Sub() Click("ИнструментТвик", DialogResult.OK, DialogResult.OK)))
+        Assert.StartsWith("Ошибка", Reg("query HKEY_CURRENT_USER\keyroll"))
+
+        Dim lines = {"""Имя""=""значение""", "@=dword:0000000c", """Двоичный""=hex:0a,ff", """Удален""=-"}
+        For i As Integer = 0 To lines.Length - 1
+            Dim file As String = DataPath("tvik", "import_" & i & ".reg")
+            IO.File.WriteAllText(file, "Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & If(i = 3, "[-", "[") & Key & "]" & vbCrLf & lines(i) & vbCrLf, Text.Encoding.Unicode)
+            CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = file
+            Click("ИнструментовИмпортТвик", DialogResult.OK)
+            IO.File.Delete(file)
+        Next
+        Dim added = Enumerable.Range(3, 4).Select(Function(r) String.Join("|", Enumerable.Range(0, 6).Select(Function(c) grid.Rows(r).Cells(c).Value))).ToArray()
+        Assert.Equal({"4|import_0|" & Key & "|Имя|SZ|значение", "5|import_1|" & Key & "||dword|0000000c", "6|import_2|" & Key & "|Двоичный|BINARY|0AFF", "7|import_3|" & Key & "|Удален|SZ|"}, added)
+        Assert.True(grid.Rows(5).Cells(3).Selected)
+        Assert.False(IO.File.Exists(DataPath("value.reg")))
+        Assert.StartsWith("Ошибка", Reg("query HKEY_CURRENT_USER\keyroll"))
+    End Sub
+
+    <Fact>
+    Public Sub AKeyIsExportedAndAMissingOneReported()
+        Reg("add " & Key & " /v Имя /d 1")
+        Rows({Key, "Имя", "SZ", "1"}, {Key & "\Missing", "", "", ""})
+        Assert.Contains("[" & Key & "]" & vbCrLf & """Имя""=""1""", Assert.Single(NewFiles("export", Sub() Click("ИнструментовРегЭкспорт", DialogResult.OK))))
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        Assert.Empty(NewFiles("export", Sub() Click("ИнструментовРегЭкспорт", DialogResult.OK, DialogResult.OK)))
+        Assert.Empty(NewFiles("export", Sub() Click("ИнструментовРегЭкспорт", DialogResult.Cancel)))
+    End Sub
+
+    <Fact>
+    Public Sub AHiveIsSavedAndRestored()
+        IO.File.Delete(DataPath("histor.log"))
+        Reg("add " & Key & "\Sub /v Имя /d 1")
+        Rows({Key, "", "", ""}, {Key & "\Missing", "", "", ""})
+        Click("ИнструментКустСохранить", DialogResult.OK)
+        Dim hive As String = DataPath("save", "kust_KeyrollTest.hiv")
+        Assert.True(IO.File.Exists(hive))
+        Reg("delete " & Key & "\Sub /f")
+        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = hive
+        Click("ИнструментКустВостановить", DialogResult.OK, DialogResult.OK)
+        Assert.Contains("Имя    REG_SZ    1", Reg("query " & Key & "\Sub /v Имя"))
+        Assert.StartsWith("Восстановление куста; " & Key & "; Файл " & hive, IO.File.ReadAllText(DataPath("histor.log")))
+        IO.File.Delete(hive)
+
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        Click("ИнструментКустСохранить", DialogResult.OK, DialogResult.OK)
+        Assert.False(IO.File.Exists(DataPath("save", "kust_Missing.hiv")))
+    End Sub
+
+    <Fact>
+    Public Sub TheTableIsExportedWithItsProgressAndCanBeStopped()
+        Rows({Key, "Первый", "SZ", "1"}, {Key, "", "SZ", "2"}, {Key, "Третий", "DWORD", "3"})
+        Dim item As ToolStripItem = O("Окно1.ИнструментовТаблицаЭкспорт")
+        Dim text As String = Assert.Single(NewFiles("export", Sub() Click("ИнструментовТаблицаЭкспорт", DialogResult.OK)))
+        Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Первый""=""1""" & vbCrLf & vbCrLf &
+                     "[" & Key & "]" & vbCrLf & "@=""2""" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Третий""=dword:00000003" & vbCrLf & vbCrLf, text)
+        Assert.Equal("3", O("Окно3.НадписьОстаток").Props.Text)
+        Assert.False(CodeAlg.Progress0Progress0.Visible)
+        Assert.True(item.Enabled)
+
+        Dim stopper As New Timer() With {.Interval = 10}
+        AddHandler stopper.Tick, Sub()
+                                     If Not CodeAlg.Progress0Progress0.Visible Then Return
+                                     stopper.Stop()
+                                     CType(O("Progress.КнопкаСтоп"), Button).PerformClick()
+                                 End Sub
+        stopper.Start()
+        text = Assert.Single(NewFiles("export", Sub() Click("ИнструментовТаблицаЭкспорт", DialogResult.OK)))
+        Assert.NotEqual("3", O("Окно3.НадписьОстаток").Props.Text)
+        Assert.Contains("Первый", text)
+        Assert.DoesNotContain("Третий", text)
+
+        CodeAlg.Progress0Progress0.Show()
+        O("Progress.ПамятьСкорость").Props.Value = "5"
+        CType(O("Progress.СекундомерСек"), Timer).Enabled = False
+        Raise(O("Progress.Секундомер1"), "OnTick", EventArgs.Empty)
+        Assert.Equal({"5", "0"}, {O("Progress.НадписьСкорость").Props.Text, O("Progress.ПамятьСкорость").Props.Value})
+        Assert.True(CType(O("Progress.СекундомерСек"), Timer).Enabled)
+        O("Окно3.НадписьСтроки").Props.Text = "125"
+        O("Окно3.НадписьОстаток").Props.Text = "5"
+        Raise(O("Progress.СекундомерСек"), "OnTick", EventArgs.Empty)
+        Assert.Equal("2", O("Progress.НадписьЗначение").Props.Text)
+        Assert.True(CType(O("Progress.Панель 1"), Control).Visible)
+        CType(O("Progress.Секундомер1"), Timer).Stop()
+        CType(O("Progress.СекундомерСек"), Timer).Stop()
+        CodeAlg.Progress0Progress0.Close()
+    End Sub
+End Class
