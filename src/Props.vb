@@ -788,4 +788,62 @@ Public Class Props
     End Sub
 #End Region
 
+#Region "Access databases"
+    ''' <summary>
+    ''' The open database, through the connection class the program's settings name (AccessConnection,
+    ''' AccessConnectionString with {0} for the file: the OleDb connection to the Access engine).
+    ''' </summary>
+    Private Shared Function Database(ByVal file As Object) As IDbConnection
+        Dim settings As Specialized.NameValueCollection = Configuration.ConfigurationManager.AppSettings
+        Dim connection As IDbConnection = CType(Activator.CreateInstance(Type.GetType(settings("AccessConnection"), True), String.Format(settings("AccessConnectionString"), FilePath(file))), IDbConnection)
+        connection.Open()
+        Return connection
+    End Function
+
+    ''' <summary>The rows a query of the database selects.</summary>
+    Private Shared Function Selected(ByVal file As Object, ByVal sql As String) As List(Of Object())
+        Dim rows As New List(Of Object())
+        Using connection As IDbConnection = Database(file), command As IDbCommand = connection.CreateCommand()
+            command.CommandText = sql
+            Using reader As IDataReader = command.ExecuteReader()
+                While reader.Read()
+                    Dim row(reader.FieldCount - 1) As Object
+                    reader.GetValues(row)
+                    rows.Add(row)
+                End While
+            End Using
+        End Using
+        Return rows
+    End Function
+
+    ''' <summary>Loads a table of the database; one that can't be read leaves this table as it is.</summary>
+    Public Sub OpenAccess(ByVal file As Object, ByVal table As Object)
+        Dim rows As List(Of Object())
+        Try
+            rows = Selected(file, "SELECT * FROM " & S(table))
+        Catch ex As Exception
+            Return
+        End Try
+        Fill(rows)
+    End Sub
+
+    ''' <summary>Fills this table with what the query selects (kind "access").</summary>
+    Public Sub SQLqueryselect(ByVal kind As Object, ByVal file As Object, ByVal sql As Object)
+        Fill(Selected(file, S(sql)))
+    End Sub
+
+    ''' <summary>Runs a statement (kind "access"); the values given fill its "?" parameters in turn.</summary>
+    Public Sub SQLqueryinto(ByVal kind As Object, ByVal file As Object, ByVal sql As Object, ByVal ParamArray values As Object())
+        Using connection As IDbConnection = Database(file), command As IDbCommand = connection.CreateCommand()
+            command.CommandText = S(sql)
+            For Each value As Object In values
+                Dim parameter As IDbDataParameter = command.CreateParameter()
+                parameter.Value = Un(value)
+                command.Parameters.Add(parameter)
+            Next
+            command.ExecuteNonQuery()
+        End Using
+    End Sub
+#End Region
+
 End Class

@@ -14,7 +14,7 @@ Public Module Child
                 Dim raised As Object = GetType(CodeAlg).GetProperty(parts(0).Split("."c)(0)).GetValue(Nothing, Nothing)
                 Dim method As String = parts(0).Split("."c, "="c)(1)
                 Dim argsType As Type = raised.GetType().GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).First(Function(m) m.Name = method).GetParameters()(0).ParameterType
-                Raise(raised, method, If(argsType Is GetType(LinkLabelLinkClickedEventArgs), New LinkLabelLinkClickedEventArgs(New LinkLabel.Link()), Activator.CreateInstance(argsType, click.Substring(click.IndexOf("="c) + 1))))
+                Raise(raised, method, If(argsType Is GetType(LinkLabelLinkClickedEventArgs), New LinkLabelLinkClickedEventArgs(New LinkLabel.Link()), If(click.Contains("="), Activator.CreateInstance(argsType, click.Substring(click.IndexOf("="c) + 1)), EventArgs.Empty)))
                 Continue For
             End If
             Dim target As Object = GetType(CodeAlg).GetProperty(parts(0)).GetValue(Nothing, Nothing)

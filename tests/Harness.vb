@@ -9,7 +9,8 @@ Public Module Harness
     Public Sub Up()
         If started Then Return
         started = True
-        IO.File.Delete(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "recent.ini"))
+        IO.File.Delete(DataPath("recent.ini"))
+        Databases.Make(DataPath())
         Start.Build()
         Start.RaiseCreated()
     End Sub

@@ -1,0 +1,124 @@
+Public Class AccessTests
+    Implements IDisposable
+    Private ReadOnly grid As DataGridView, database As String = DataPath("access", "db_keyroll.accdb")
+
+    Public Sub New()
+        Up()
+        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
+        grid = O("Окно1.Таблица1")
+        For Each made As String In IO.Directory.GetFiles(DataPath("access"))
+            IO.File.Delete(made)
+        Next
+        Databases.Make(DataPath())
+        CType(O("Окно1.ГалочкаБаза"), CheckBox).Checked = True
+        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CType(O("Окно1.ГалочкаБаза"), CheckBox).Checked = False
+        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+    End Sub
+
+    ''' <summary>A column of the database table, as the program's own query reads it.</summary>
+    Private Function Column(ByVal table As String, ByVal name As String) As String()
+        O("Окно3.Таблица2").Props.SQLqueryselect("access", database, "SELECT " & name & " FROM " & table)
+        Dim values As String() = Enumerable.Range(0, CInt(O("Окно3.Таблица2").Props.Getlastrow(""))).Select(Function(r) CStr(O("Окно3.Таблица2").Props.Itemvalue(r, 0))).ToArray()
+        O("Окно3.Таблица2").Props.Cleartable()
+        Return values
+    End Function
+
+    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
+        Answer(Sub() CType(O("Окно1." & name), ToolStripItem).PerformClick(), answers)
+    End Sub
+
+    <Fact>
+    Public Sub EachCategoryButtonOpensItsDatabaseTable()
+        Dim buttons As String() = {"Защита", "Проводник", "Меню", "Стол", "Компьютер", "Enternet", "Паналь", "Настройка", "Запрет", "Процесор", "Запуск", "Конфигурация"}
+        Dim files As String() = {"zashhita_sistemy", "provodnik_explorer", "menju_pusk", "rabochij_stol", "moj_kompjuter", "internet_explorer", "panel_upravlenija", "nastrojka_windows", "zapret", "processor", "zapusk_programm", "konfiguracija"}
+        For i As Integer = 0 To buttons.Length - 1
+            CType(O("Окно1.Кнопка" & buttons(i)), Button).PerformClick()
+            Assert.Equal("Таблица данных Access - db_keyroll.accdb", O("Окно1.Окно1").Props.Text)
+            Assert.Equal(If(i < 11, (i + 1) & " ", ""), O("Окно3.НадписьТаблица").Props.Text)
+            Assert.Equal(IO.File.ReadAllLines(DataPath("rtf", files(i) & ".rtf"))(0).Split(vbTab(0))(1), O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+        Next
+        For Each own In {("Мой", "my_list"), ("Тест", "test")}
+            CType(O("Окно1.Кнопка" & own.Item1), Button).PerformClick()
+            Assert.Equal("Таблица данных Access - " & own.Item2 & ".accdb", O("Окно1.Окно1").Props.Text)
+            Assert.Equal(CStr(IO.File.ReadAllLines(DataPath("rtf", own.Item2 & ".rtf")).Length), O("Окно1.Таблица1").Props.Getlastrow(""))
+        Next
+        Assert.Equal("Да", O("Окно1.Список1").Props.Enabled)
+
+        IO.File.Move(database, database & ".away")
+        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        IO.File.Move(database & ".away", database)
+        Assert.Equal("Таблица данных Access - test.accdb", O("Окно1.Окно1").Props.Text)
+        Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+    End Sub
+
+    <Fact>
+    Public Sub EditsUndoRedoAddAndDeleteReachTheDatabase()
+        grid.CurrentCell = grid.Rows(1).Cells(1)
+        Assert.True(grid.BeginEdit(True))
+        grid.EditingControl.Text = "Изменено"
+        grid.EndEdit()
+        Assert.Equal("Изменено", Column("KEYROLL1", "Комментарий")(1))
+        Click("Инструмент Отмена")
+        Assert.Equal("Запретить редактор реестра", Column("KEYROLL1", "Комментарий")(1))
+        Click("Инструмент Вперед")
+        Assert.Equal("Изменено", Column("KEYROLL1", "Комментарий")(1))
+
+        grid.CurrentCell = grid.Rows(3).Cells(1)
+        O("Окно1.Таблица1").Props.Rowsadd("", "", "", "", "", "")
+        Assert.Equal({"1", "2", "3", "4"}, Column("KEYROLL1", "№"))
+        Assert.Equal("Комментарий", O("Окно1.Таблица1").Props.Itemvalue(3, 1))
+        grid.CurrentCell = grid.Rows(0).Cells(1)
+        Click("Всплывающее меню Список СтрокаDell")
+        Assert.Equal({"2", "3", "4"}, Column("KEYROLL1", "№"))
+        Click("Всплывающее меню Список УдлВсе")
+        Assert.Empty(Column("KEYROLL1", "№"))
+        Assert.Equal("0", O("Окно1.Таблица1").Props.Getlastrow(""))
+    End Sub
+
+    <Fact>
+    Public Sub SearchShowsTheMatchingRowsOrSaysNothingWasFound()
+        CType(O("Окно1.Список1"), ComboBox).SelectedItem = "Комментарий"
+        O("Окно1.ТекстЗапросов").Props.Text = "Запретить"
+        CType(O("Окно1.КнопкаВывод"), Button).PerformClick()
+        Assert.True(CodeAlg.Окно30Окно30.Visible)
+        Assert.Equal({"DisableRegistryTools", "DisableTaskMgr"}, {O("Окно3.Таблица2").Props.Itemvalue(0, 3), O("Окно3.Таблица2").Props.Itemvalue(1, 3)})
+        CodeAlg.Окно30Окно30.Close()
+        O("Окно1.ТекстЗапросов").Props.Text = "нет такого"
+        Answer(Sub() CType(O("Окно1.КнопкаВывод"), Button).PerformClick(), DialogResult.OK)
+        Assert.False(CodeAlg.Окно30Окно30.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub DatabasesAreCreatedOpenedAndNotSavedAsTables()
+        Click("Инструмент СоздатьAcces")
+        Assert.Equal("Access", CodeAlg.Окно20Окно20.Text)
+        O("Окно2.ТекстИмя").Props.Text = "новая"
+        CType(O("Окно2.СписокAccess"), ComboBox).SelectedItem = "mdb"
+        CType(O("Окно2.КнопкаИмя"), Button).PerformClick()
+        Assert.False(CodeAlg.Окно20Окно20.Visible)
+        Assert.Equal(IO.File.ReadAllBytes(DataPath("access", "keyroll.mdbbak")), IO.File.ReadAllBytes(DataPath("access", "новая.mdb")))
+
+        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "my_list.accdb")
+        Click("Инструмент ОткрытьAcces", DialogResult.OK)
+        Assert.Equal("Таблица данных Access - my_list.accdb", O("Окно1.Окно1").Props.Text)
+        Assert.Equal("Data\ico\Database.png", O("Окно1.НадписьТаблицы").Props.Image)
+        Assert.Equal("Пример строкового параметра", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
+
+        IO.File.WriteAllText(DataPath("access", "плохая.accdb"), "не база")
+        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "плохая.accdb")
+        Click("Инструмент ОткрытьAcces", DialogResult.OK)
+        Assert.Equal("Таблица данных Access - my_list.accdb", O("Окно1.Окно1").Props.Text)
+        Assert.Equal("Пример строкового параметра", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
+        Click("Инструмент СохранитьТаблицу", DialogResult.OK)
+    End Sub
+
+    <Fact>
+    Public Sub AnAccessTableIsReopenedAfterARestart()
+        RunChild("Окно10ГалочкаБаза0.OnClick Окно10КнопкаПроводник0 Окно10Меню1_Файл_Выход0")
+        Assert.Equal("Таблица данных Access - db_keyroll.accdb|Проводник|Data\ico\provodnik.png", RunChild("").Split({vbLf}, StringSplitOptions.None)(0).Trim())
+    End Sub
+End Class
