@@ -769,10 +769,15 @@ Public Class Props
         File.WriteAllLines(FilePath(path), rows, Encoding.UTF8)
     End Sub
 
-    ''' <summary>Loads a table file; a file that can't be read leaves the table as it is.</summary>
+    ''' <summary>
+    ''' Loads a table file; a missing file, or one that is no table file (a line of another number
+    ''' of cells), leaves the table as it is.
+    ''' </summary>
     Public Sub Opentable(ByVal path As Object)
         If Existfile(path) = "Нет" Then Return
-        Fill(File.ReadAllLines(FilePath(path), Encoding.UTF8).Select(Function(l) CType(l.Split(vbTab(0)), Object())))
+        Dim rows As Object()() = File.ReadAllLines(FilePath(path), Encoding.UTF8).Select(Function(l) CType(l.Split(vbTab(0)), Object())).ToArray()
+        If rows.Any(Function(row) row.Length <> Grid.Columns.Count) Then Return
+        Fill(rows)
     End Sub
 
     Private Sub Fill(ByVal rows As IEnumerable(Of Object()))

@@ -38,7 +38,7 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Public Sub ATableOpensThroughTheDialog()
+    Public Sub ATableOpensThroughTheDialogAndAFailedOneLeavesThePrevious()
         CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
         grid.Rows(0).Cells(1).Value = "changed"
         CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "test.rtf")
@@ -47,6 +47,13 @@ Public Class FileTests
         Assert.Equal("Data\ico\tablica2.png", O("Окно1.НадписьТаблицы").Props.Image)
         Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
 
+        IO.File.WriteAllText(DataPath("rtf", "bad.rtf"), "{\rtf1 no table}")
+        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "bad.rtf")
+        Click("Окно1.Инструмент ОткрытьТаблицу", DialogResult.OK)
+        IO.File.Delete(DataPath("rtf", "bad.rtf"))
+        Assert.Equal("Таблица - test.rtf", O("Окно1.Окно1").Props.Text)
+        Assert.NotEqual("1 ", O("Окно1.Таблица1").Props.Itemvalue(0, 0))
+        Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
     End Sub
 
     <Fact>
