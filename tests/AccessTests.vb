@@ -11,12 +11,12 @@ Public Class AccessTests
         Next
         Databases.Make(DataPath())
         CType(O("Окно1.ГалочкаБаза"), CheckBox).Checked = True
-        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        Click("Окно1.КнопкаЗащита")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CType(O("Окно1.ГалочкаБаза"), CheckBox).Checked = False
-        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        Click("Окно1.КнопкаЗащита")
     End Sub
 
     ''' <summary>A column of the database table, as the program's own query reads it.</summary>
@@ -26,10 +26,6 @@ Public Class AccessTests
         O("Окно3.Таблица2").Props.Cleartable()
         Return values
     End Function
-
-    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
-        Answer(Sub() CType(O("Окно1." & name), ToolStripItem).PerformClick(), answers)
-    End Sub
 
     <Fact>
     Public Sub EachCategoryButtonOpensItsDatabaseTable()
@@ -49,7 +45,7 @@ Public Class AccessTests
         Assert.Equal("Да", O("Окно1.Список1").Props.Enabled)
 
         IO.File.Move(database, database & ".away")
-        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        Click("Окно1.КнопкаЗащита")
         IO.File.Move(database & ".away", database)
         Assert.Equal("Таблица данных Access - test.accdb", O("Окно1.Окно1").Props.Text)
         Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
@@ -62,9 +58,9 @@ Public Class AccessTests
         grid.EditingControl.Text = "Изменено"
         grid.EndEdit()
         Assert.Equal("Изменено", Column("KEYROLL1", "Комментарий")(1))
-        Click("Инструмент Отмена")
+        Click("Окно1.Инструмент Отмена")
         Assert.Equal("Запретить редактор реестра", Column("KEYROLL1", "Комментарий")(1))
-        Click("Инструмент Вперед")
+        Click("Окно1.Инструмент Вперед")
         Assert.Equal("Изменено", Column("KEYROLL1", "Комментарий")(1))
 
         grid.CurrentCell = grid.Rows(3).Cells(1)
@@ -72,9 +68,9 @@ Public Class AccessTests
         Assert.Equal({"1", "2", "3", "4"}, Column("KEYROLL1", "№"))
         Assert.Equal("Комментарий", O("Окно1.Таблица1").Props.Itemvalue(3, 1))
         grid.CurrentCell = grid.Rows(0).Cells(1)
-        Click("Всплывающее меню Список СтрокаDell")
+        Click("Окно1.Всплывающее меню Список СтрокаDell")
         Assert.Equal({"2", "3", "4"}, Column("KEYROLL1", "№"))
-        Click("Всплывающее меню Список УдлВсе")
+        Click("Окно1.Всплывающее меню Список УдлВсе")
         Assert.Empty(Column("KEYROLL1", "№"))
         Assert.Equal("0", O("Окно1.Таблица1").Props.Getlastrow(""))
     End Sub
@@ -83,37 +79,37 @@ Public Class AccessTests
     Public Sub SearchShowsTheMatchingRowsOrSaysNothingWasFound()
         CType(O("Окно1.Список1"), ComboBox).SelectedItem = "Комментарий"
         O("Окно1.ТекстЗапросов").Props.Text = "Запретить"
-        CType(O("Окно1.КнопкаВывод"), Button).PerformClick()
+        Click("Окно1.КнопкаВывод")
         Assert.True(CodeAlg.Окно30Окно30.Visible)
         Assert.Equal({"DisableRegistryTools", "DisableTaskMgr"}, {O("Окно3.Таблица2").Props.Itemvalue(0, 3), O("Окно3.Таблица2").Props.Itemvalue(1, 3)})
         CodeAlg.Окно30Окно30.Close()
         O("Окно1.ТекстЗапросов").Props.Text = "нет такого"
-        Answer(Sub() CType(O("Окно1.КнопкаВывод"), Button).PerformClick(), DialogResult.OK)
+        Click("Окно1.КнопкаВывод", DialogResult.OK)
         Assert.False(CodeAlg.Окно30Окно30.Visible)
     End Sub
 
     <Fact>
     Public Sub DatabasesAreCreatedOpenedAndNotSavedAsTables()
-        Click("Инструмент СоздатьAcces")
+        Click("Окно1.Инструмент СоздатьAcces")
         Assert.Equal("Access", CodeAlg.Окно20Окно20.Text)
         O("Окно2.ТекстИмя").Props.Text = "новая"
         CType(O("Окно2.СписокAccess"), ComboBox).SelectedItem = "mdb"
-        CType(O("Окно2.КнопкаИмя"), Button).PerformClick()
+        Click("Окно2.КнопкаИмя")
         Assert.False(CodeAlg.Окно20Окно20.Visible)
         Assert.Equal(IO.File.ReadAllBytes(DataPath("access", "keyroll.mdbbak")), IO.File.ReadAllBytes(DataPath("access", "новая.mdb")))
 
         CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "my_list.accdb")
-        Click("Инструмент ОткрытьAcces", DialogResult.OK)
+        Click("Окно1.Инструмент ОткрытьAcces", DialogResult.OK)
         Assert.Equal("Таблица данных Access - my_list.accdb", O("Окно1.Окно1").Props.Text)
         Assert.Equal("Data\ico\Database.png", O("Окно1.НадписьТаблицы").Props.Image)
         Assert.Equal("Пример строкового параметра", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
 
         IO.File.WriteAllText(DataPath("access", "плохая.accdb"), "не база")
         CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "плохая.accdb")
-        Click("Инструмент ОткрытьAcces", DialogResult.OK)
+        Click("Окно1.Инструмент ОткрытьAcces", DialogResult.OK)
         Assert.Equal("Таблица данных Access - my_list.accdb", O("Окно1.Окно1").Props.Text)
         Assert.Equal("Пример строкового параметра", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
-        Click("Инструмент СохранитьТаблицу", DialogResult.OK)
+        Click("Окно1.Инструмент СохранитьТаблицу", DialogResult.OK)
     End Sub
 
     <Fact>

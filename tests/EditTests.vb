@@ -4,7 +4,7 @@ Public Class EditTests
     Public Sub New()
         Up()
         CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
-        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        Click("Окно1.КнопкаЗащита")
         grid = O("Окно1.Таблица1")
     End Sub
 
@@ -33,19 +33,19 @@ Public Class EditTests
     Public Sub ADeletedRowIsPutBackAndAllRowsDelete()
         Dim row1 As String = String.Join(",", Enumerable.Range(0, 6).Select(Function(c) grid.Rows(1).Cells(c).Value))
         grid.CurrentCell = grid.Rows(1).Cells(2)
-        CType(O("Окно1.Всплывающее меню Список СтрокаDell"), ToolStripItem).PerformClick()
+        Click("Окно1.Всплывающее меню Список СтрокаDell")
         Assert.Equal("2", O("Окно1.Таблица1").Props.Getlastrow(""))
         Assert.Equal("Да", O("Окно1.Инструмент Отмена").Props.Enabled)
-        CType(O("Окно1.Инструмент Отмена"), ToolStripItem).PerformClick()
+        Click("Окно1.Инструмент Отмена")
         Assert.Equal("3", O("Окно1.Таблица1").Props.Getlastrow(""))
         Assert.Equal(row1, String.Join(",", Enumerable.Range(0, 6).Select(Function(c) grid.Rows(1).Cells(c).Value)))
 
-        CType(O("Окно1.Меню1 Настройки Вид"), ToolStripMenuItem).PerformClick()
+        Click("Окно1.Меню1 Настройки Вид")
         grid.CurrentCell = grid.Rows(0).Cells(2)
-        CType(O("Окно1.Всплывающее меню Список СтрокаDell"), ToolStripItem).PerformClick()
+        Click("Окно1.Всплывающее меню Список СтрокаDell")
         Assert.Equal("Нет", O("Окно1.Инструмент Отмена").Props.Enabled)
-        CType(O("Окно1.Меню1 Настройки Вид"), ToolStripMenuItem).PerformClick()
-        CType(O("Окно1.Всплывающее меню Список УдлВсе"), ToolStripItem).PerformClick()
+        Click("Окно1.Меню1 Настройки Вид")
+        Click("Окно1.Всплывающее меню Список УдлВсе")
         Assert.Equal("0", O("Окно1.Таблица1").Props.Getlastrow(""))
     End Sub
 End Class

@@ -7,25 +7,21 @@ Public Class FileTests
         grid = O("Окно1.Таблица1")
     End Sub
 
-    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
-        Answer(Sub() CType(O(name), ToolStripItem).PerformClick(), answers)
-    End Sub
-
     <Fact>
     Public Sub ANewTableIsMadeFromTheTemplateAfterTheSavePrompt()
-        CType(O("Окно1.КнопкаТест"), Button).PerformClick()
+        Click("Окно1.КнопкаТест")
         grid.Rows(0).Cells(1).Value = "changed"
         Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.Cancel)
         Assert.False(CodeAlg.Окно20Окно20.Visible)
         Click("Окно1.Меню1 Файл Создать", DialogResult.No)
         Assert.True(CodeAlg.Окно20Окно20.Visible)
         Assert.Equal("1", IO.File.ReadAllLines(DataPath("rtf", "test.rtf"))(0).Split(vbTab(0))(0))
-        CType(O("Окно2.КнопкаОтмена"), Button).PerformClick()
+        Click("Окно2.КнопкаОтмена")
         Assert.False(CodeAlg.Окно20Окно20.Visible)
 
         Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.No)
         O("Окно2.ТекстИмя").Props.Text = "scratch"
-        CType(O("Окно2.КнопкаИмя"), Button).PerformClick()
+        Click("Окно2.КнопкаИмя")
         Assert.False(CodeAlg.Окно20Окно20.Visible)
         Assert.Equal("Таблица - scratch.rtf", O("Окно1.Окно1").Props.Text)
         Assert.Equal("scratch", O("Окно1.НадписьТаблицы").Props.Text)
@@ -33,13 +29,13 @@ Public Class FileTests
         O("Окно1.Таблица1").Props.Rowsadd("1", "a", "HKEY_CURRENT_USER\Software\Keyroll", "b", "SZ", "c")
         Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.Yes)
         Assert.Equal({"1" & vbTab & "a" & vbTab & "HKEY_CURRENT_USER\Software\Keyroll" & vbTab & "b" & vbTab & "SZ" & vbTab & "c"}, IO.File.ReadAllLines(DataPath("rtf", "scratch.rtf")))
-        CType(O("Окно2.КнопкаОтмена"), Button).PerformClick()
+        Click("Окно2.КнопкаОтмена")
         IO.File.Delete(DataPath("rtf", "scratch.rtf"))
     End Sub
 
     <Fact>
     Public Sub ATableOpensThroughTheDialogAndAFailedOneLeavesThePrevious()
-        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        Click("Окно1.КнопкаЗащита")
         grid.Rows(0).Cells(1).Value = "changed"
         CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "test.rtf")
         Click("Окно1.Меню1 Файл Открыть", DialogResult.No, DialogResult.OK)

@@ -34,6 +34,17 @@ Public Module Harness
         End Using
     End Function
 
+    ''' <summary>Clicks the button or menu item of that unique name, answering the windows it opens in turn.</summary>
+    Public Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
+        Dim target As Object = O(name)
+        Answer(Sub() target.PerformClick(), answers)
+    End Sub
+
+    ''' <summary>What reg prints for the arguments: the tests read and write the registry through reg, as the program does.</summary>
+    Public Function Reg(ByVal arguments As String) As String
+        Return O("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
+    End Function
+
     ''' <summary>Runs the action, answering each modal window it opens with the next answer in turn.</summary>
     Public Sub Answer(ByVal action As Action, ByVal ParamArray answers As DialogResult())
         Dim pending As New Queue(Of DialogResult)(answers)

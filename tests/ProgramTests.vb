@@ -5,7 +5,7 @@ Public Class ProgramTests
 
     <Fact>
     Public Sub TheAboutTextTypesItselfToTheSignatureAndTheLink()
-        CType(O("Окно1.Меню1 Помощь О_програме"), ToolStripItem).PerformClick()
+        Click("Окно1.Меню1 Помощь О_програме")
         Dim label As Label = O("Program.Надпись1"), timer As Timer = O("Program.Секундомер1")
         Assert.True(CodeAlg.Program0Program0.Visible And timer.Enabled)
         Assert.False(CType(O("Program.Ссылка1"), Control).Visible)
@@ -26,7 +26,7 @@ Public Class ProgramTests
 
     <Fact>
     Public Sub TheKeysPanelOpensAndCloses()
-        CType(O("Окно1.Меню1 Помощь Клавиши"), ToolStripItem).PerformClick()
+        Click("Окно1.Меню1 Помощь Клавиши")
         Assert.True(CodeAlg.Program0Program0.Visible And CType(O("Program.Панель 1"), Control).Visible)
         Assert.Equal(1.0, CodeAlg.Program0Program0.Opacity)
         Assert.Contains("Enter", CType(O("Program.НадписьКлава"), Control).Text)
@@ -35,7 +35,7 @@ Public Class ProgramTests
         CodeAlg.Program0Program0.FormBorderStyle = FormBorderStyle.Sizable
         Raise(O("Program.НадписьКлава"), "OnClick", EventArgs.Empty)
         Assert.Equal(FormBorderStyle.FixedToolWindow, CodeAlg.Program0Program0.FormBorderStyle)
-        CType(O("Program.КнопкаВыкл"), Button).PerformClick()
+        Click("Program.КнопкаВыкл")
         Assert.False(CodeAlg.Program0Program0.Visible Or CType(O("Program.Панель 1"), Control).Visible)
         Assert.Equal(0.85, CodeAlg.Program0Program0.Opacity, 2)
     End Sub

@@ -18,20 +18,11 @@ Public Class RegistryTests
         grid.CurrentCell = grid.Rows(0).Cells(1)
     End Sub
 
-    ''' <summary>What reg prints for the arguments: the registry is read and written through reg, as the program does.</summary>
-    Private Function Reg(ByVal arguments As String) As String
-        Return O("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
-    End Function
-
     ''' <summary>The data of the value as reg query prints it, or "" when there is none.</summary>
     Private Function Value(ByVal path As String, ByVal name As String) As String
         Dim line As String = Reg("query """ & path & """ " & If(name = "", "/ve", "/v """ & name & """")).Split(vbLf(0)).FirstOrDefault(Function(l) l.Contains("    REG_"))
         Return If(line Is Nothing, "", line.Substring(line.LastIndexOf("    ") + 4).Trim())
     End Function
-
-    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
-        Answer(Sub() CType(O("Окно1.Всплывающее меню Список " & name), ToolStripItem).PerformClick(), answers)
-    End Sub
 
     <Fact>
     Public Sub TheRightsCheckRunsAtStartAndOnAdminClickAndHover()
@@ -68,19 +59,19 @@ Public Class RegistryTests
     Public Sub RowsAreWrittenToTheRegistryAndLogged()
         IO.File.Delete(DataPath("histor.log"))
         Rows({Key, "", "", ""}, {Key, "Параметр", "DWORD", "12"}, {Key, "", "SZ", "умолчание"})
-        Click("Изменение", DialogResult.OK, DialogResult.OK)
+        Click("Окно1.Всплывающее меню Список Изменение", DialogResult.OK, DialogResult.OK)
         Assert.DoesNotContain("Ошибка", Reg("query " & Key))
         grid.CurrentCell = grid.Rows(1).Cells(1)
-        Click("Изменение", DialogResult.OK, DialogResult.OK)
+        Click("Окно1.Всплывающее меню Список Изменение", DialogResult.OK, DialogResult.OK)
         Assert.Equal("0xc", Value(Key, "Параметр"))
         grid.CurrentCell = grid.Rows(2).Cells(1)
         O("Окно1.ТекстПуть").Props.Text = Key
-        Click("Изменение", DialogResult.OK, DialogResult.OK)
+        Click("Окно1.Всплывающее меню Список Изменение", DialogResult.OK, DialogResult.OK)
         Assert.Equal("умолчание", Value(Key, ""))
         Dim log As String() = IO.File.ReadAllLines(DataPath("histor.log"))
         Assert.Equal(3, log.Length)
         Assert.All(log, Sub(line) Assert.StartsWith("Добавлен; ", line))
-        Click("Изменение", DialogResult.Cancel)
+        Click("Окно1.Всплывающее меню Список Изменение", DialogResult.Cancel)
         Assert.Equal(3, IO.File.ReadAllLines(DataPath("histor.log")).Length)
     End Sub
 
@@ -89,11 +80,11 @@ Public Class RegistryTests
         IO.File.Delete(DataPath("histor.log"))
         Reg("add " & Key & " /v Параметр /d 1")
         Rows({Key, "Параметр", "SZ", "1"})
-        Click("УдалитьПараметр", DialogResult.No)
+        Click("Окно1.Всплывающее меню Список УдалитьПараметр", DialogResult.No)
         Assert.Equal("1", Value(Key, "Параметр"))
-        Click("УдалитьПараметр", DialogResult.Yes, DialogResult.OK)
+        Click("Окно1.Всплывающее меню Список УдалитьПараметр", DialogResult.Yes, DialogResult.OK)
         Assert.Equal("", Value(Key, "Параметр"))
-        Click("УдалитьРаздел", DialogResult.Yes, DialogResult.OK)
+        Click("Окно1.Всплывающее меню Список УдалитьРаздел", DialogResult.Yes, DialogResult.OK)
         Assert.StartsWith("Ошибка", Reg("query " & Key))
         Dim log As String() = IO.File.ReadAllLines(DataPath("histor.log"))
         Assert.StartsWith("Удален параметр; ", log(0))
@@ -103,7 +94,7 @@ Public Class RegistryTests
     <Fact>
     Public Sub TheRegistryItemOpensTheEditorAtTheRowsKey()
         Rows({"HKCU\Software\KeyrollTest", "", "", ""})
-        Click("Реестр")
+        Click("Окно1.Всплывающее меню Список Реестр")
         Assert.Equal("Компьютер\HKEY_CURRENT_USER\Software\KeyrollTest", Value("HKCU\Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "LastKey"))
     End Sub
 

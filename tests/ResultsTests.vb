@@ -4,13 +4,9 @@ Public Class ResultsTests
     Public Sub New()
         Up()
         CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
-        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        Click("Окно1.КнопкаЗащита")
         grid = O("Окно1.Таблица1")
         results = O("Окно3.Таблица2")
-    End Sub
-
-    Private Sub Click(ByVal name As String)
-        CType(O(name), ToolStripItem).PerformClick()
     End Sub
 
     <Fact>
@@ -54,11 +50,11 @@ Public Class ResultsTests
     <Fact>
     Public Sub SearchSelectsTheCellThatHoldsTheText()
         O("Окно1.ТекстЗапросов").Props.Text = "диспетчер"
-        CType(O("Окно1.КнопкаВывод"), Button).PerformClick()
+        Click("Окно1.КнопкаВывод")
         Assert.Equal({2, 1}, {grid.CurrentCell.RowIndex, grid.CurrentCell.ColumnIndex})
         Assert.True(grid.CurrentCell.Selected)
         O("Окно1.ТекстЗапросов").Props.Text = ""
-        CType(O("Окно1.КнопкаВывод"), Button).PerformClick()
+        Click("Окно1.КнопкаВывод")
         Assert.Equal("Ничто", O("Окно1.ТекстЗапросов").Props.Text)
     End Sub
 End Class

@@ -27,13 +27,13 @@ End Class
 Public Class WindowTests
     Public Sub New()
         Up()
-        CType(O("Окно1.КнопкаЗащита"), Button).PerformClick()
+        Click("Окно1.КнопкаЗащита")
     End Sub
 
     <Fact>
     Public Sub CaptionAndTitleChangesKeepTheTempCopyAndTheSearchList()
         Dim temp As String = IO.Path.GetTempPath()
-        CType(O("Окно1.КнопкаСтол"), Button).PerformClick()
+        Click("Окно1.КнопкаСтол")
         Assert.False(IO.File.Exists(IO.Path.Combine(temp, "Защита системы.rtf")))
         Assert.Equal(IO.File.ReadAllLines(DataPath("rtf", "rabochij_stol.rtf")), IO.File.ReadAllLines(IO.Path.Combine(temp, "Рабочий стол.rtf")))
         Assert.Equal("Нет", O("Окно1.Список1").Props.Enabled)

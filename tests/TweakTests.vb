@@ -10,10 +10,6 @@ Public Class TweakTests
         O("Окно1.Таблица1").Props.Cleartable()
     End Sub
 
-    Private Function Reg(ByVal arguments As String) As String
-        Return O("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
-    End Function
-
     Private Sub Rows(ParamArray rows As String()())
         For Each row As String() In rows
             O("Окно1.Таблица1").Props.Rowsadd({CStr(grid.Rows.Count), "Проверка"}.Concat(row).ToArray())
@@ -31,19 +27,15 @@ Public Class TweakTests
         Return texts
     End Function
 
-    Private Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
-        Answer(Sub() CType(O("Окно1." & name), ToolStripItem).PerformClick(), answers)
-    End Sub
-
     <Fact>
     Public Sub ARowBecomesATweakFileAndImportsBack()
         Rows({Key, "Имя", "SZ", "значение"}, {Key, "", "SZ", "по умолчанию"}, {Key, "Число", "DWORD", "abc"})
-        Dim files As String() = NewFiles("tvik", Sub() Click("ИнструментТвик", DialogResult.OK))
+        Dim files As String() = NewFiles("tvik", Sub() Click("Окно1.ИнструментТвик", DialogResult.OK))
         Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Имя""=""значение""", Assert.Single(files))
         grid.CurrentCell = grid.Rows(1).Cells(1)
-        Assert.EndsWith("[" & Key & "]" & vbCrLf & "@=""по умолчанию""", Assert.Single(NewFiles("tvik", Sub() Click("ИнструментТвик", DialogResult.OK))))
+        Assert.EndsWith("[" & Key & "]" & vbCrLf & "@=""по умолчанию""", Assert.Single(NewFiles("tvik", Sub() Click("Окно1.ИнструментТвик", DialogResult.OK))))
         grid.CurrentCell = grid.Rows(2).Cells(1)
-        Assert.Empty(NewFiles("tvik", Sub() Click("ИнструментТвик", DialogResult.OK, DialogResult.OK)))
+        Assert.Empty(NewFiles("tvik", Sub() Click("Окно1.ИнструментТвик", DialogResult.OK, DialogResult.OK)))
         Assert.StartsWith("Ошибка", Reg("query HKEY_CURRENT_USER\keyroll"))
 
         Dim lines = {"""Имя""=""значение""", "@=dword:0000000c", """Двоичный""=hex:0a,ff", """Удален""=-"}
@@ -51,7 +43,7 @@ Public Class TweakTests
             Dim file As String = DataPath("tvik", "import_" & i & ".reg")
             IO.File.WriteAllText(file, "Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & If(i = 3, "[-", "[") & Key & "]" & vbCrLf & lines(i) & vbCrLf, Text.Encoding.Unicode)
             CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = file
-            Click("ИнструментовИмпортТвик", DialogResult.OK)
+            Click("Окно1.ИнструментовИмпортТвик", DialogResult.OK)
             IO.File.Delete(file)
         Next
         Dim added = Enumerable.Range(3, 4).Select(Function(r) String.Join("|", Enumerable.Range(0, 6).Select(Function(c) grid.Rows(r).Cells(c).Value))).ToArray()
@@ -65,10 +57,10 @@ Public Class TweakTests
     Public Sub AKeyIsExportedAndAMissingOneReported()
         Reg("add " & Key & " /v Имя /d 1")
         Rows({Key, "Имя", "SZ", "1"}, {Key & "\Missing", "", "", ""})
-        Assert.Contains("[" & Key & "]" & vbCrLf & """Имя""=""1""", Assert.Single(NewFiles("export", Sub() Click("ИнструментовРегЭкспорт", DialogResult.OK))))
+        Assert.Contains("[" & Key & "]" & vbCrLf & """Имя""=""1""", Assert.Single(NewFiles("export", Sub() Click("Окно1.ИнструментовРегЭкспорт", DialogResult.OK))))
         grid.CurrentCell = grid.Rows(1).Cells(1)
-        Assert.Empty(NewFiles("export", Sub() Click("ИнструментовРегЭкспорт", DialogResult.OK, DialogResult.OK)))
-        Assert.Empty(NewFiles("export", Sub() Click("ИнструментовРегЭкспорт", DialogResult.Cancel)))
+        Assert.Empty(NewFiles("export", Sub() Click("Окно1.ИнструментовРегЭкспорт", DialogResult.OK, DialogResult.OK)))
+        Assert.Empty(NewFiles("export", Sub() Click("Окно1.ИнструментовРегЭкспорт", DialogResult.Cancel)))
     End Sub
 
     <Fact>
@@ -76,18 +68,18 @@ Public Class TweakTests
         IO.File.Delete(DataPath("histor.log"))
         Reg("add " & Key & "\Sub /v Имя /d 1")
         Rows({Key, "", "", ""}, {Key & "\Missing", "", "", ""})
-        Click("ИнструментКустСохранить", DialogResult.OK)
+        Click("Окно1.ИнструментКустСохранить", DialogResult.OK)
         Dim hive As String = DataPath("save", "kust_KeyrollTest.hiv")
         Assert.True(IO.File.Exists(hive))
         Reg("delete " & Key & "\Sub /f")
         CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = hive
-        Click("ИнструментКустВостановить", DialogResult.OK, DialogResult.OK)
+        Click("Окно1.ИнструментКустВостановить", DialogResult.OK, DialogResult.OK)
         Assert.Contains("Имя    REG_SZ    1", Reg("query " & Key & "\Sub /v Имя"))
         Assert.StartsWith("Восстановление куста; " & Key & "; Файл " & hive, IO.File.ReadAllText(DataPath("histor.log")))
         IO.File.Delete(hive)
 
         grid.CurrentCell = grid.Rows(1).Cells(1)
-        Click("ИнструментКустСохранить", DialogResult.OK, DialogResult.OK)
+        Click("Окно1.ИнструментКустСохранить", DialogResult.OK, DialogResult.OK)
         Assert.False(IO.File.Exists(DataPath("save", "kust_Missing.hiv")))
     End Sub
 
@@ -95,7 +87,7 @@ Public Class TweakTests
     Public Sub TheTableIsExportedWithItsProgressAndCanBeStopped()
         Rows({Key, "Первый", "SZ", "1"}, {Key, "", "SZ", "2"}, {Key, "Третий", "DWORD", "3"})
         Dim item As ToolStripItem = O("Окно1.ИнструментовТаблицаЭкспорт")
-        Dim text As String = Assert.Single(NewFiles("export", Sub() Click("ИнструментовТаблицаЭкспорт", DialogResult.OK)))
+        Dim text As String = Assert.Single(NewFiles("export", Sub() Click("Окно1.ИнструментовТаблицаЭкспорт", DialogResult.OK)))
         Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Первый""=""1""" & vbCrLf & vbCrLf &
                      "[" & Key & "]" & vbCrLf & "@=""2""" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Третий""=dword:00000003" & vbCrLf & vbCrLf, text)
         Assert.Equal("3", O("Окно3.НадписьОстаток").Props.Text)
@@ -106,10 +98,10 @@ Public Class TweakTests
         AddHandler stopper.Tick, Sub()
                                      If Not CodeAlg.Progress0Progress0.Visible Then Return
                                      stopper.Stop()
-                                     CType(O("Progress.КнопкаСтоп"), Button).PerformClick()
+                                     Click("Progress.КнопкаСтоп")
                                  End Sub
         stopper.Start()
-        text = Assert.Single(NewFiles("export", Sub() Click("ИнструментовТаблицаЭкспорт", DialogResult.OK)))
+        text = Assert.Single(NewFiles("export", Sub() Click("Окно1.ИнструментовТаблицаЭкспорт", DialogResult.OK)))
         Assert.NotEqual("3", O("Окно3.НадписьОстаток").Props.Text)
         Assert.Contains("Первый", text)
         Assert.DoesNotContain("Третий", text)
