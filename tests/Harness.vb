@@ -86,3 +86,25 @@ Public Module Events
         target.GetType().GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 End Module
+
+''' <summary>Tests on an empty Таблица1 whose rows name the scratch key HKEY_CURRENT_USER\Software\KeyrollTest.</summary>
+Public MustInherit Class ScratchTable
+    Protected Const Key As String = "HKEY_CURRENT_USER\Software\KeyrollTest"
+    Protected ReadOnly grid As DataGridView
+
+    Protected Sub New()
+        Up()
+        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
+        grid = O("Окно1.Таблица1")
+        Reg("delete " & Key & " /f")
+        O("Окно1.Таблица1").Props.Cleartable()
+    End Sub
+
+    ''' <summary>Adds the rows given (key, name, type, value); the first one is current.</summary>
+    Protected Sub Rows(ParamArray rows As String()())
+        For Each row As String() In rows
+            O("Окно1.Таблица1").Props.Rowsadd({CStr(grid.Rows.Count), "Проверка"}.Concat(row).ToArray())
+        Next
+        grid.CurrentCell = grid.Rows(0).Cells(1)
+    End Sub
+End Class

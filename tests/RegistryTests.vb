@@ -1,22 +1,5 @@
 Public Class RegistryTests
-    Private Const Key As String = "HKEY_CURRENT_USER\Software\KeyrollTest"
-    Private ReadOnly grid As DataGridView
-
-    Public Sub New()
-        Up()
-        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
-        grid = O("Окно1.Таблица1")
-        Reg("delete " & Key & " /f")
-        O("Окно1.Таблица1").Props.Cleartable()
-    End Sub
-
-    ''' <summary>A table of the rows given (key, name, type, value), the first one current.</summary>
-    Private Sub Rows(ParamArray rows As String()())
-        For Each row As String() In rows
-            O("Окно1.Таблица1").Props.Rowsadd({"1", "Проверка"}.Concat(row).ToArray())
-        Next
-        grid.CurrentCell = grid.Rows(0).Cells(1)
-    End Sub
+    Inherits ScratchTable
 
     ''' <summary>The data of the value as reg query prints it, or "" when there is none.</summary>
     Private Function Value(ByVal path As String, ByVal name As String) As String

@@ -1,21 +1,5 @@
 Public Class TweakTests
-    Private Const Key As String = "HKEY_CURRENT_USER\Software\KeyrollTest"
-    Private ReadOnly grid As DataGridView
-
-    Public Sub New()
-        Up()
-        CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
-        grid = O("Окно1.Таблица1")
-        Reg("delete " & Key & " /f")
-        O("Окно1.Таблица1").Props.Cleartable()
-    End Sub
-
-    Private Sub Rows(ParamArray rows As String()())
-        For Each row As String() In rows
-            O("Окно1.Таблица1").Props.Rowsadd({CStr(grid.Rows.Count), "Проверка"}.Concat(row).ToArray())
-        Next
-        grid.CurrentCell = grid.Rows(0).Cells(1)
-    End Sub
+    Inherits ScratchTable
 
     ''' <summary>Runs the action and returns the files it left in the folder of Data, deleting them.</summary>
     Private Function NewFiles(ByVal folder As String, ByVal action As Action) As String()
