@@ -76,6 +76,11 @@ Public Class FileTests
         Assert.StartsWith(DataPath("rtf", "rabochij_stol.rtf") & "; ; Рабочий стол; Data\ico\stol.png", IO.File.ReadAllText(DataPath("recent.ini"), Text.Encoding.GetEncoding(866)))
         Assert.Equal("Таблица - rabochij_stol.rtf|Рабочий стол|Data\ico\stol.png", RunChild("").Split({vbLf}, StringSplitOptions.None)(0).Trim())
         Assert.False(IO.File.Exists(DataPath("recent.ini")))
+
+        IO.File.Copy(DataPath("rtf", "rabochij_stol.rtf"), DataPath("save", "rabochij_stol.rtf"))
+        RunChild("Окно10КнопкаСтол0 Окно10Меню1_Файл_Выход0")
+        IO.File.Delete(DataPath("save", "rabochij_stol.rtf"))
+        Assert.False(IO.File.Exists(DataPath("recent.ini")))
     End Sub
 
     <Fact>
