@@ -52,10 +52,7 @@ Public Class Props
         End Set
     End Property
 
-    Public Property Visible As Object
-        Get
-            Return Da(o.Visible)
-        End Get
+    Public WriteOnly Property Visible As Object
         Set(ByVal value As Object)
             o.Visible = returnBoolean(Un(value))
         End Set
@@ -164,13 +161,10 @@ Public Class Props
         End Set
     End Property
 
+    ''' <summary>"нормальный" is the only state the handlers ask for.</summary>
     Public WriteOnly Property Windowstate As Object
         Set(ByVal value As Object)
-            Select Case S(value)
-                Case "свернутый" : o.WindowState = FormWindowState.Minimized
-                Case "развернутый" : o.WindowState = FormWindowState.Maximized
-                Case Else : o.WindowState = FormWindowState.Normal
-            End Select
+            If S(value) = "нормальный" Then o.WindowState = FormWindowState.Normal
         End Set
     End Property
 
@@ -528,28 +522,19 @@ Public Class Props
         End Get
     End Property
 
-    Public Property Initialdirectory As Object
-        Get
-            Return o.Dialog.InitialDirectory
-        End Get
+    Public WriteOnly Property Initialdirectory As Object
         Set(ByVal value As Object)
             o.Dialog.InitialDirectory = FilePath(value)
         End Set
     End Property
 
-    Public Property Filter As Object
-        Get
-            Return o.Dialog.Filter
-        End Get
+    Public WriteOnly Property Filter As Object
         Set(ByVal value As Object)
             o.Dialog.Filter = S(value)
         End Set
     End Property
 
-    Public Property Title As Object
-        Get
-            Return o.Dialog.Title
-        End Get
+    Public WriteOnly Property Title As Object
         Set(ByVal value As Object)
             o.Dialog.Title = S(value)
         End Set
@@ -701,10 +686,7 @@ Public Class Props
         End Set
     End Property
 
-    Public Property Columnswidth(ByVal column As Object) As Object
-        Get
-            Return CStr(Grid.Columns(N(column)).Width)
-        End Get
+    Public WriteOnly Property Columnswidth(ByVal column As Object) As Object
         Set(ByVal value As Object)
             Grid.Columns(N(column)).Width = N(value)
         End Set

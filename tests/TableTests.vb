@@ -48,9 +48,9 @@ Public Class WindowTests
         CodeAlg.Окно10Окно10.Width = 1000
         O("Окно1.Таблица1").Props.Columnswidth(5) = 100
         CodeAlg.Окно10Окно10.Width = 1020
-        Assert.Equal("100", O("Окно1.Таблица1").Props.Columnswidth(5))
+        Assert.Equal(100, CType(O("Окно1.Таблица1"), DataGridView).Columns(5).Width)
         CodeAlg.Окно10Окно10.Width = 1100
-        Assert.Equal("700", O("Окно1.Таблица1").Props.Columnswidth(5))
+        Assert.Equal(700, CType(O("Окно1.Таблица1"), DataGridView).Columns(5).Width)
         CodeAlg.Окно10Окно10.Width = 1000
     End Sub
 
