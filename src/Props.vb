@@ -28,6 +28,10 @@ Public Class Props
         Return CInt(Int(ToDouble(Un(value))))
     End Function
 
+    ''' <summary>
+    ''' A random number below upTo. The handlers call it as Props.RandomNumber and, through the
+    ''' project's import of Props, as RandomNumber: one member serves both.
+    ''' </summary>
     Public Shared Function RandomNumber(ByVal upTo As Object) As String
         Static generator As New Random()
         Return CStr(generator.Next(N(upTo)))
@@ -35,11 +39,10 @@ Public Class Props
 
     Public Property Text As Object
         Get
-            If TypeOf o Is runM Then Return o.Value
             Return o.Text
         End Get
         Set(ByVal value As Object)
-            If TypeOf o Is runM Then o.Value = S(value) Else o.Text = S(value)
+            o.Text = S(value)
         End Set
     End Property
 
