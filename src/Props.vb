@@ -307,14 +307,14 @@ Public Class Props
     ''' A Windows path as the handlers write it: "\" parts folders, and a path that begins with
     ''' "\" is taken from the program's folder.
     ''' </summary>
-    Public Shared Function FilePath(ByVal path As Object) As String
+    Private Shared Function FilePath(ByVal path As Object) As String
         Dim p As String = Trim(S(path))
         If p.StartsWith("\") Then p = Papks("папка проекта") & p.Substring(1)
         Return p.Replace("\"c, IO.Path.DirectorySeparatorChar)
     End Function
 
     ''' <summary>"cp866", "юникод" (UTF-16 with its mark) or "по умолчанию".</summary>
-    Public Shared Function Enc(ByVal name As Object) As Encoding
+    Private Shared Function Enc(ByVal name As Object) As Encoding
         Select Case LCase(S(name))
             Case "cp866" : Return Encoding.GetEncoding(866)
             Case "юникод" : Return Encoding.Unicode
