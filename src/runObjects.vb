@@ -22,6 +22,10 @@ Public Class runLb
     End Sub
 End Class
 
+''' <summary>
+''' A table. Mono's DataGridView raises some events otherwise than Windows; the overrides make up
+''' for it, so that the handlers see them as on Windows.
+''' </summary>
 Public Class runTl
     Inherits DataGridView
     Public Props As Object = New Props(Me)
@@ -29,6 +33,79 @@ Public Class runTl
     Public Shadows Event Created As EventHandler
     Public Sub RaiseCreated()
         RaiseEvent Created(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Mono raises no RowHeaderMouseClick: a click on a row header makes the row current, then raises it.</summary>
+    Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
+        MyBase.OnMouseClick(e)
+        Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+        If hit.Type <> DataGridViewHitTestType.RowHeader Then Return
+        CurrentCell = Rows(hit.RowIndex).Cells(If(CurrentCell Is Nothing, 0, CurrentCell.ColumnIndex))
+        Rows(hit.RowIndex).Selected = True
+        OnRowHeaderMouseClick(New DataGridViewCellMouseEventArgs(-1, hit.RowIndex, e.X, e.Y, e))
+    End Sub
+
+    ' Mono ends an edit that a key, a mouse press or a new current cell ends with CellEndEdit before
+    ' CellLeave; Windows raises CellLeave first. While such a move runs, CellEndEdit waits for the
+    ' CellLeave, or for the move's end.
+    Private moving As Integer
+    Private endedEdit As DataGridViewCellEventArgs
+
+    Private Sub Move(ByVal action As Action)
+        moving += 1
+        Try
+            action()
+        Finally
+            moving -= 1
+            If moving = 0 Then RaiseEndedEdit()
+        End Try
+    End Sub
+
+    Private Sub RaiseEndedEdit()
+        Dim e As DataGridViewCellEventArgs = endedEdit
+        endedEdit = Nothing
+        If e IsNot Nothing Then MyBase.OnCellEndEdit(e)
+    End Sub
+
+    Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+        Dim handled As Boolean
+        Move(Sub() handled = MyBase.ProcessDataGridViewKey(e))
+        Return handled
+    End Function
+
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        Move(Sub() MyBase.OnMouseDown(e))
+    End Sub
+
+    Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+        Dim done As Boolean
+        Move(Sub() done = MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick))
+        Return done
+    End Function
+
+    Protected Overrides Sub OnCellLeave(ByVal e As DataGridViewCellEventArgs)
+        MyBase.OnCellLeave(e)
+        RaiseEndedEdit()
+    End Sub
+
+    ' Mono raises no RowsAdded for a row the user fills in the new-row line. It comes once a value
+    ' typed there is committed, after the grid's own edit, since the handler reloads the table.
+    Private newRowEdited As Boolean
+
+    Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+        newRowEdited = Rows(e.RowIndex).IsNewRow
+        MyBase.OnCellBeginEdit(e)
+    End Sub
+
+    Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+        If newRowEdited Then BeginInvoke(New MethodInvoker(Sub() RowFilled(e)))
+        newRowEdited = False
+        If moving > 0 Then endedEdit = e Else MyBase.OnCellEndEdit(e)
+    End Sub
+
+    ''' <summary>Mono shows the value put into the new-row line only once its edit is over.</summary>
+    Private Sub RowFilled(ByVal e As DataGridViewCellEventArgs)
+        If e.RowIndex < Rows.Count AndAlso CStr(If(Rows(e.RowIndex).Cells(e.ColumnIndex).Value, "")) <> "" Then OnRowsAdded(New DataGridViewRowsAddedEventArgs(e.RowIndex, 1))
     End Sub
 End Class
 

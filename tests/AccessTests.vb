@@ -53,20 +53,21 @@ Public Class AccessTests
 
     <Fact>
     Public Sub EditsUndoRedoAddAndDeleteReachTheDatabase()
-        grid.CurrentCell = grid.Rows(1).Cells(1)
-        Assert.True(grid.BeginEdit(True))
-        grid.EditingControl.Text = "Изменено"
-        grid.EndEdit()
+        TypeInto(grid, 1, 1, "Изменено")
         Assert.Equal("Изменено", Column("KEYROLL1", "Комментарий")(1))
         Click("Окно1.Инструмент Отмена")
         Assert.Equal("Запретить редактор реестра", Column("KEYROLL1", "Комментарий")(1))
         Click("Окно1.Инструмент Вперед")
         Assert.Equal("Изменено", Column("KEYROLL1", "Комментарий")(1))
 
-        grid.CurrentCell = grid.Rows(3).Cells(1)
-        O("Окно1.Таблица1").Props.Rowsadd("", "", "", "", "", "")
+        ClickAt(grid, grid.GetCellDisplayRectangle(1, 3, False))
+        Application.DoEvents()
+        Assert.Equal({"1", "2", "3"}, Column("KEYROLL1", "№"))
+        TypeInto(grid, 3, 1, "Новая строка")
         Assert.Equal({"1", "2", "3", "4"}, Column("KEYROLL1", "№"))
         Assert.Equal("Комментарий", O("Окно1.Таблица1").Props.Itemvalue(3, 1))
+        Click("Окно1.КнопкаЗащита")
+        Assert.Equal({"4", "Комментарий", "Раздел"}, {0, 1, 2}.Select(Function(c) CStr(O("Окно1.Таблица1").Props.Itemvalue(3, c))))
         grid.CurrentCell = grid.Rows(0).Cells(1)
         Click("Окно1.Всплывающее меню Список СтрокаDell")
         Assert.Equal({"2", "3", "4"}, Column("KEYROLL1", "№"))

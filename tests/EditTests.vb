@@ -8,17 +8,10 @@ Public Class EditTests
         grid = O("Окно1.Таблица1")
     End Sub
 
-    Private Sub Edit(ByVal row As Integer, ByVal column As Integer, ByVal value As String)
-        grid.CurrentCell = grid.Rows(row).Cells(column)
-        Assert.True(grid.BeginEdit(True))
-        grid.EditingControl.Text = value
-        grid.EndEdit()
-    End Sub
-
     <Fact>
     Public Sub EditingACellIsUndoneAndRedone()
         grid.Rows(1).Cells(0).Value = "9"
-        Edit(1, 1, "Новый комментарий")
+        TypeInto(grid, 1, 1, "Новый комментарий")
         Assert.Equal("2", O("Окно1.Таблица1").Props.Itemvalue(1, 0))
         Assert.Equal("Комментарий", O("Окно1.ПамятьТип").Props.Value)
         Dim undo As ToolStripItem = O("Окно1.Инструмент Отмена"), redo As ToolStripItem = O("Окно1.Инструмент Вперед")

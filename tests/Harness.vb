@@ -85,6 +85,23 @@ Public Module Events
     Public Sub Raise(ByVal target As Object, ByVal onMethod As String, ByVal e As EventArgs)
         target.GetType().GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
+
+    ''' <summary>A left click in the middle of the area, as Mono's WinForms delivers it: MouseDown, then MouseClick and MouseUp.</summary>
+    Public Sub ClickAt(ByVal target As Control, ByVal area As Rectangle)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, area.X + area.Width \ 2, area.Y + area.Height \ 2, 0)
+        Raise(target, "OnMouseDown", e)
+        Raise(target, "OnMouseClick", e)
+        Raise(target, "OnMouseUp", e)
+    End Sub
+
+    ''' <summary>Types the value into the cell and ends the edit as a move to the next cell ends it.</summary>
+    Public Sub TypeInto(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As Integer, ByVal value As String)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        Assert.True(grid.BeginEdit(True))
+        grid.EditingControl.Text = value
+        grid.CurrentCell = grid.Rows(row).Cells(column + 1)
+        Application.DoEvents()
+    End Sub
 End Module
 
 ''' <summary>Tests on an empty Таблица1 whose rows name the scratch key HKEY_CURRENT_USER\Software\KeyrollTest.</summary>

@@ -25,16 +25,17 @@ Public Class RegistryTests
     Public Sub ARowIsReadFromTheRegistryByHeaderClickOrEnter()
         Reg("add " & Key & " /v Имя /t REG_DWORD /d 7")
         Reg("add " & Key & " /ve /d ""по умолчанию""")
-        Rows({Key, "Имя", "", ""}, {Key, "", "", ""}, {Key & "\Missing", "x", "", ""})
-        Raise(grid, "OnRowHeaderMouseClick", New DataGridViewCellMouseEventArgs(-1, 0, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
-        Assert.Equal({"DWORD", "0x7"}, {O("Окно1.Таблица1").Props.Itemvalue(0, 4), O("Окно1.Таблица1").Props.Itemvalue(0, 5)})
+        Rows({Key, "", "", ""}, {Key, "Имя", "", ""}, {Key & "\Missing", "x", "", ""})
+        ClickAt(grid, grid.GetCellDisplayRectangle(-1, 1, False))
+        Assert.Equal(1, grid.CurrentCell.RowIndex)
+        Assert.Equal({"DWORD", "0x7"}, {O("Окно1.Таблица1").Props.Itemvalue(1, 4), O("Окно1.Таблица1").Props.Itemvalue(1, 5)})
 
-        grid.CurrentCell = grid.Rows(1).Cells(1)
+        grid.CurrentCell = grid.Rows(0).Cells(1)
         Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-        Assert.Equal({"SZ", "по умолчанию"}, {O("Окно1.Таблица1").Props.Itemvalue(1, 4), O("Окно1.Таблица1").Props.Itemvalue(1, 5)})
+        Assert.Equal({"SZ", "по умолчанию"}, {O("Окно1.Таблица1").Props.Itemvalue(0, 4), O("Окно1.Таблица1").Props.Itemvalue(0, 5)})
 
-        grid.CurrentCell = grid.Rows(2).Cells(1)
-        Answer(Sub() Raise(grid, "OnRowHeaderMouseClick", New DataGridViewCellMouseEventArgs(-1, 2, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))), DialogResult.OK)
+        Answer(Sub() ClickAt(grid, grid.GetCellDisplayRectangle(-1, 2, False)), DialogResult.OK)
+        Assert.Equal(2, grid.CurrentCell.RowIndex)
         Assert.StartsWith("Ошибка: Не удается найти", O("Окно1.ТекстДаные").Props.Text)
     End Sub
 
