@@ -103,6 +103,9 @@ Public Module Start
                  Окно10Инструмент_Разделитель_50, "-", Окно10ИнструментТвик0, "Твик", Окно10ИнструментовРегЭкспорт0, "Экспорт раздела",
                  Окно10ИнструментовРазделитель60, "-", Окно10ИнструментовТаблицаЭкспорт0, "Экспорт таблицы", Окно10ИнструментовИмпортТвик0, "Импорт твика",
                  Окно10ИнструментРазделитель70, "-", Окно10ИнструментКустСохранить0, "Сохранить куст", Окно10ИнструментКустВостановить0, "Восстановить куст")
+        For Each item As ToolStripItem In Окно10Панель_инструментов10.Items
+            item.Overflow = ToolStripItemOverflow.AsNeeded
+        Next
         Окно10Инструмент_Отмена0.Enabled = False
         Окно10Инструмент_Вперед0.Enabled = False
 
@@ -172,6 +175,7 @@ Public Module Start
 
         Dock(form, DockStyle.Top, Окно10Меню10, Окно10Панель_инструментов10)
         Dock(form, DockStyle.Fill, Окно10Двойная_панель10)
+        form.Padding = New Padding(0, 0, 0, 6)
         Окно10Двойная_панель10.SplitterDistance = 190
         Окно10Двойная_панель10.FixedPanel = FixedPanel.Panel1
         Окно10ТекстДаные0.Multiline = True
@@ -259,7 +263,7 @@ Public Module Start
         Program0НадписьКлава0.Height = 40
         Program0НадписьКлава20.Height = 40
         Dock(form, DockStyle.Bottom, Program0Ссылка10, Program0КнопкаВыкл0)
-        Dock(form, DockStyle.Fill, Program0Панель_10, Program0Надпись10)
+        Dock(form, DockStyle.Fill, Program0Надпись10, Program0Панель_10)
         Hidden(form, Program0Текстовый_документ10)
     End Sub
 

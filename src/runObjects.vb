@@ -10,6 +10,21 @@ Public Class runF
     Public Sub RaiseCreated()
         RaiseEvent Created(Me, EventArgs.Empty)
     End Sub
+
+    ''' <summary>
+    ''' Mono's Application.Exit raises FormClosing again on a window that is already closing (the
+    ''' handlers call it from FormClosing); as on Windows, a closing window raises it once.
+    ''' </summary>
+    Private closing As Boolean
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        If closing Then Return
+        closing = True
+        Try
+            MyBase.OnFormClosing(e)
+        Finally
+            closing = False
+        End Try
+    End Sub
 End Class
 
 Public Class runLb
@@ -155,6 +170,15 @@ Public Class runTPl
     Public MyObj As Object = Me
     Public Sub New()
         MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Mono lays out the overflow while an item that comes back from it still stands there, so the
+    ''' item keeps its overflow place; a second pass puts it back in the strip.
+    ''' </summary>
+    Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+        MyBase.OnLayout(e)
+        MyBase.OnLayout(e)
     End Sub
 End Class
 

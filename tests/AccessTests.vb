@@ -60,8 +60,7 @@ Public Class AccessTests
         Click("Окно1.Инструмент Вперед")
         Assert.Equal("Изменено", Column("KEYROLL1", "Комментарий")(1))
 
-        ClickAt(grid, grid.GetCellDisplayRectangle(1, 3, False))
-        Application.DoEvents()
+        MouseClick(grid, grid.GetCellDisplayRectangle(1, 3, False))
         Assert.Equal({"1", "2", "3"}, Column("KEYROLL1", "№"))
         TypeInto(grid, 3, 1, "Новая строка")
         Assert.Equal({"1", "2", "3", "4"}, Column("KEYROLL1", "№"))

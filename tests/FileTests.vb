@@ -72,7 +72,9 @@ Public Class FileTests
 
     <Fact>
     Public Sub ClosingWritesTheRecentTableAndTheNextStartReopensIt()
-        RunChild("Окно10КнопкаСтол0 Окно10Меню1_Файл_Выход0")
+        Dim exitCode As Integer = -1
+        RunChild("Окно10КнопкаСтол0 Окно10Окно10.Close", exitCode)
+        Assert.Equal(0, exitCode)
         Assert.StartsWith(DataPath("rtf", "rabochij_stol.rtf") & "; ; Рабочий стол; Data\ico\stol.png", IO.File.ReadAllText(DataPath("recent.ini"), Text.Encoding.GetEncoding(866)))
         Assert.Equal("Таблица - rabochij_stol.rtf|Рабочий стол|Data\ico\stol.png", RunChild("").Split({vbLf}, StringSplitOptions.None)(0).Trim())
         Assert.False(IO.File.Exists(DataPath("recent.ini")))

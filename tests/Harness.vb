@@ -25,11 +25,12 @@ Public Module Harness
     End Function
 
     ''' <summary>Runs the program in a process of its own (module Child); returns what it and the programs it started printed.</summary>
-    Public Function RunChild(ByVal clicks As String) As String
+    Public Function RunChild(ByVal clicks As String, Optional ByRef exitCode As Integer = 0) As String
         Dim child As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tests.exe")
         Using running As Process = Process.Start(New ProcessStartInfo("mono", """" & child & """ " & clicks) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.GetEncoding(866)})
             Dim printed As String = running.StandardOutput.ReadToEnd()
             running.WaitForExit()
+            exitCode = running.ExitCode
             Return printed
         End Using
     End Function
@@ -86,12 +87,20 @@ Public Module Events
         target.GetType().GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
-    ''' <summary>A left click in the middle of the area, as Mono's WinForms delivers it: MouseDown, then MouseClick and MouseUp.</summary>
-    Public Sub ClickAt(ByVal target As Control, ByVal area As Rectangle)
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, area.X + area.Width \ 2, area.Y + area.Height \ 2, 0)
-        Raise(target, "OnMouseDown", e)
-        Raise(target, "OnMouseClick", e)
-        Raise(target, "OnMouseUp", e)
+    ''' <summary>
+    ''' Clicks the middle of the control's area with the mouse of the X display (xdotool), as a user
+    ''' does, its window raised first, and lets the program handle the click.
+    ''' </summary>
+    Public Sub MouseClick(ByVal target As Control, ByVal area As Rectangle, Optional ByVal clicks As Integer = 1)
+        If target.FindForm() IsNot Nothing Then target.FindForm().BringToFront()
+        Application.DoEvents()
+        Dim at As Point = target.PointToScreen(New Point(area.X + area.Width \ 2, area.Y + area.Height \ 2))
+        Process.Start("xdotool", "mousemove " & at.X & " " & at.Y & " click --repeat " & clicks & " --delay 80 1").WaitForExit()
+        Dim until As Date = Date.Now.AddMilliseconds(500)
+        While Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
     End Sub
 
     ''' <summary>Types the value into the cell and ends the edit as a move to the next cell ends it.</summary>

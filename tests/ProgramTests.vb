@@ -30,10 +30,10 @@ Public Class ProgramTests
         Assert.True(CodeAlg.Program0Program0.Visible And CType(O("Program.Панель 1"), Control).Visible)
         Assert.Equal(1.0, CodeAlg.Program0Program0.Opacity)
         Assert.Contains("Enter", CType(O("Program.НадписьКлава"), Control).Text)
-        Raise(O("Program.НадписьКлава2"), "OnClick", EventArgs.Empty)
+        MouseClick(O("Program.НадписьКлава2"), CType(O("Program.НадписьКлава2"), Control).ClientRectangle)
         Assert.Equal(FormBorderStyle.FixedToolWindow, CodeAlg.Program0Program0.FormBorderStyle)
         CodeAlg.Program0Program0.FormBorderStyle = FormBorderStyle.Sizable
-        Raise(O("Program.НадписьКлава"), "OnClick", EventArgs.Empty)
+        MouseClick(O("Program.НадписьКлава"), CType(O("Program.НадписьКлава"), Control).ClientRectangle)
         Assert.Equal(FormBorderStyle.FixedToolWindow, CodeAlg.Program0Program0.FormBorderStyle)
         Click("Program.КнопкаВыкл")
         Assert.False(CodeAlg.Program0Program0.Visible Or CType(O("Program.Панель 1"), Control).Visible)

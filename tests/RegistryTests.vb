@@ -26,7 +26,7 @@ Public Class RegistryTests
         Reg("add " & Key & " /v Имя /t REG_DWORD /d 7")
         Reg("add " & Key & " /ve /d ""по умолчанию""")
         Rows({Key, "", "", ""}, {Key, "Имя", "", ""}, {Key & "\Missing", "x", "", ""})
-        ClickAt(grid, grid.GetCellDisplayRectangle(-1, 1, False))
+        MouseClick(grid, grid.GetCellDisplayRectangle(-1, 1, False))
         Assert.Equal(1, grid.CurrentCell.RowIndex)
         Assert.Equal({"DWORD", "0x7"}, {O("Окно1.Таблица1").Props.Itemvalue(1, 4), O("Окно1.Таблица1").Props.Itemvalue(1, 5)})
 
@@ -34,7 +34,7 @@ Public Class RegistryTests
         Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Assert.Equal({"SZ", "по умолчанию"}, {O("Окно1.Таблица1").Props.Itemvalue(0, 4), O("Окно1.Таблица1").Props.Itemvalue(0, 5)})
 
-        Answer(Sub() ClickAt(grid, grid.GetCellDisplayRectangle(-1, 2, False)), DialogResult.OK)
+        Answer(Sub() MouseClick(grid, grid.GetCellDisplayRectangle(-1, 2, False)), DialogResult.OK)
         Assert.Equal(2, grid.CurrentCell.RowIndex)
         Assert.StartsWith("Ошибка: Не удается найти", O("Окно1.ТекстДаные").Props.Text)
     End Sub

@@ -86,7 +86,8 @@ Public Class WindowTests
         onTop.PerformClick()
         Assert.False(CodeAlg.Окно10Окно10.TopMost Or onTop.Checked)
 
-        Raise(CodeAlg.Окно10Окно10, "OnDoubleClick", EventArgs.Empty)
+        Dim form As Form = CodeAlg.Окно10Окно10
+        MouseClick(form, New Rectangle(form.ClientSize.Width \ 2, form.ClientSize.Height - 3, 1, 1), 2)
         Assert.True(CodeAlg.Окно30Окно30.Visible)
         CodeAlg.Окно30Окно30.Close()
         Assert.False(CodeAlg.Окно30Окно30.Visible)

@@ -14,7 +14,19 @@ Public Class TweakTests
     <Fact>
     Public Sub ARowBecomesATweakFileAndImportsBack()
         Rows({Key, "Имя", "SZ", "значение"}, {Key, "", "SZ", "по умолчанию"}, {Key, "Число", "DWORD", "abc"})
-        Dim files As String() = NewFiles("tvik", Sub() Click("Окно1.ИнструментТвик", DialogResult.OK))
+        ' At the start size, also after a narrower one while the window was hidden, the toolbar's items
+        ' past the window's edge are reached through its overflow.
+        CodeAlg.Окно10Окно10.Size = New Size(200, 680)
+        Application.DoEvents()
+        CodeAlg.Окно10Окно10.Hide()
+        CodeAlg.Окно10Окно10.Size = New Size(1000, 680)
+        CodeAlg.Окно10Окно10.Show()
+        Dim strip As ToolStrip = CodeAlg.Окно10Панель_инструментов10, overflow As ToolStripDropDown = strip.OverflowButton.DropDown
+        MouseClick(strip, strip.OverflowButton.Bounds)
+        Assert.True(overflow.Visible)
+        Assert.All(strip.Items.Cast(Of ToolStripItem), Sub(item) Assert.True(If(item.Placement = ToolStripItemPlacement.Main, strip, overflow).ClientRectangle.Contains(item.Bounds), item.Text))
+        Dim tweak As ToolStripItem = O("Окно1.ИнструментТвик")
+        Dim files As String() = NewFiles("tvik", Sub() Answer(Sub() MouseClick(overflow, tweak.Bounds), DialogResult.OK))
         Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Имя""=""значение""", Assert.Single(files))
         grid.CurrentCell = grid.Rows(1).Cells(1)
         Assert.EndsWith("[" & Key & "]" & vbCrLf & "@=""по умолчанию""", Assert.Single(NewFiles("tvik", Sub() Click("Окно1.ИнструментТвик", DialogResult.OK))))
