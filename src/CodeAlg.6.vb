@@ -25,7 +25,7 @@ Partial Module CodeAlg
             ' The access string is "KEYROLL" followed by field 2 of the record.
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Текстовый документReg").Props.Text, ";", 1), "KEYROLL" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Текстовый документReg").Props.Text, "; ", 2))
             RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text = "Таблица данных Access - " & RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Getfilename(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Текстовый документReg").Props.Text, ";", 1))
-            RunProj.GetObjFromUniqName("Окно3.НадписьТаблица").Props.Text = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Текстовый документReg").Props.Text, ";", 2)
+            RunProj.GetObjFromUniqName("Окно3.НадписьТаблица").Props.Text = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Текстовый документReg").Props.Text, "; ", 2)
 
         Else
             '/ Открытие таблицы 

@@ -456,36 +456,52 @@ Public Class Props
 
 #Region "_Реестр"
     Public Function Existsubkey(ByVal key As Object) As String
-        Return Da(RegistryKeyOf(S(key), False) IsNot Nothing)
+        Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(S(key), False)
+            Return Da(found IsNot Nothing)
+        End Using
     End Function
 
     ''' <summary>"key\\name": "\\" parts the key from the value name.</summary>
     Public Function Existkey(ByVal path As Object) As String
         Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
-        Dim found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
-        Return Da(found IsNot Nothing AndAlso found.GetValue(parts(1)) IsNot Nothing)
+        Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
+            Return Da(found IsNot Nothing AndAlso found.GetValue(parts(1)) IsNot Nothing)
+        End Using
     End Function
 
     Public Function Key(ByVal path As Object) As String
         Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
-        Dim found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
-        If found Is Nothing Then Return ""
-        Return CStr(If(found.GetValue(parts(1)), ""))
+        Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
+            If found Is Nothing Then Return ""
+            Return CStr(If(found.GetValue(parts(1)), ""))
+        End Using
     End Function
 
     ''' <summary>Writes the value; the kind "число" is a DWORD, any other a string.</summary>
     Public Sub Createkey(ByVal path As Object, ByVal value As Object, ByVal kind As Object)
         Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
-        If S(kind) = "число" Then
-            RegistryKeyOf(parts(0), True).SetValue(parts(1), N(value), Microsoft.Win32.RegistryValueKind.DWord)
-        Else
-            RegistryKeyOf(parts(0), True).SetValue(parts(1), S(value))
-        End If
+        Using written As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), True)
+            If S(kind) = "число" Then
+                written.SetValue(parts(1), N(value), Microsoft.Win32.RegistryValueKind.DWord)
+            Else
+                written.SetValue(parts(1), S(value))
+            End If
+        End Using
     End Sub
 #End Region
 
 #Region "_Показать сообщение and the file dialogs"
-    Private answer As DialogResult = DialogResult.None
+    ''' <summary>The answer to the message or dialog shown in the running event; a new event forgets it.</summary>
+    Private Property answer As DialogResult
+        Get
+            Return If(answeredIn = PropertysSobyt.Begun, answered, DialogResult.None)
+        End Get
+        Set(ByVal value As DialogResult)
+            answered = value
+            answeredIn = PropertysSobyt.Begun
+        End Set
+    End Property
+    Private answered As DialogResult = DialogResult.None, answeredIn As Integer
 
     ''' <summary>Buttons "ок", "ок отмена", "да нет", "да нет отмена"; icons by their Russian names.</summary>
     Public Sub Showmessage(ByVal text As Object, ByVal buttons As Object, ByVal icon As Object, ByVal title As Object)
@@ -558,10 +574,10 @@ Public Class Props
 #End Region
 
 #Region "Lists"
-    ''' <summary>The list's lines, one item each.</summary>
+    ''' <summary>The list's lines, one item each, each ending its line as the appended entries do.</summary>
     Public Property Items As Object
         Get
-            Return String.Join(vbCrLf, CType(o, ListBox).Items.Cast(Of Object).Select(Function(item) CStr(item)))
+            Return String.Concat(CType(o, ListBox).Items.Cast(Of Object).Select(Function(item) CStr(item) & vbCrLf))
         End Get
         Set(ByVal value As Object)
             o.Items.Clear()

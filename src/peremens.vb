@@ -78,10 +78,14 @@ Public Class PropertysSobyt
     Public E As Object
     Public Name As String
 
+    ''' <summary>Counts the events begun: a handler's own call of another, with no arguments, begins none.</summary>
+    Public Shared Begun As Integer
+
     Public Sub New(ByVal obj As Object, ByVal e As Object, Optional ByVal x As Object = Nothing, Optional ByVal name As String = "")
         Me.Obj = obj
         Me.E = e
         Me.Name = name
+        If e IsNot Nothing Then Begun += 1
     End Sub
 
     ''' <summary>Row, column or key of the event; "" when the handler was called without one.</summary>

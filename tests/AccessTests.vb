@@ -113,8 +113,11 @@ Public Class AccessTests
     End Sub
 
     <Fact>
-    Public Sub AnAccessTableIsReopenedAfterARestart()
-        RunChild("Окно10ГалочкаБаза0.OnClick Окно10КнопкаПроводник0 Окно10Меню1_Файл_Выход0")
-        Assert.Equal("Таблица данных Access - db_keyroll.accdb|Проводник|Data\ico\provodnik.png", RunChild("").Split({vbLf}, StringSplitOptions.None)(0).Trim())
+    Public Sub AnAccessTableIsReopenedAfterARestartAndEditedThere()
+        RunChild("Окно10ГалочкаБаза0.OnClick Окно10КнопкаМеню0 Окно10Меню1_Файл_Выход0")
+        Start.RaiseCreated()
+        Assert.Equal({"Таблица данных Access - db_keyroll.accdb", "Меню Пуск", "3 "}, {O("Окно1.Окно1").Props.Text, O("Окно1.НадписьТаблицы").Props.Text, O("Окно3.НадписьТаблица").Props.Text})
+        TypeInto(grid, 0, 1, "Изменено")
+        Assert.Equal("Изменено", Column("KEYROLL3", "Комментарий")(0))
     End Sub
 End Class

@@ -13,6 +13,13 @@ Public Class FileTests
         grid.Rows(0).Cells(1).Value = "changed"
         Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.Cancel)
         Assert.False(CodeAlg.Окно20Окно20.Visible)
+        ' An answer belongs to its event: the unchanged table asks nothing, and Создать and Открыть go on.
+        Click("Окно1.КнопкаТест")
+        Click("Окно1.Меню1 Файл Создать")
+        Assert.True(CodeAlg.Окно20Окно20.Visible)
+        Click("Окно2.КнопкаОтмена")
+        Click("Окно1.Меню1 Файл Открыть", DialogResult.Cancel)
+        grid.Rows(0).Cells(1).Value = "changed"
         Click("Окно1.Меню1 Файл Создать", DialogResult.No)
         Assert.True(CodeAlg.Окно20Окно20.Visible)
         Assert.Equal("1", IO.File.ReadAllLines(DataPath("rtf", "test.rtf"))(0).Split(vbTab(0))(0))
@@ -31,6 +38,13 @@ Public Class FileTests
         Assert.Equal({"1" & vbTab & "a" & vbTab & "HKEY_CURRENT_USER\Software\Keyroll" & vbTab & "b" & vbTab & "SZ" & vbTab & "c"}, IO.File.ReadAllLines(DataPath("rtf", "scratch.rtf")))
         Click("Окно2.КнопкаОтмена")
         IO.File.Delete(DataPath("rtf", "scratch.rtf"))
+        ' After that Да, an unchanged table is not saved again.
+        Click("Окно1.КнопкаТест")
+        IO.File.SetLastWriteTimeUtc(DataPath("rtf", "test.rtf"), New Date(2000, 1, 1))
+        Click("Окно1.Инструмент СоздатьТаблицу")
+        Assert.True(CodeAlg.Окно20Окно20.Visible)
+        Assert.Equal(New Date(2000, 1, 1), IO.File.GetLastWriteTimeUtc(DataPath("rtf", "test.rtf")))
+        Click("Окно2.КнопкаОтмена")
     End Sub
 
     <Fact>
@@ -96,7 +110,7 @@ Public Class FileTests
         Click("Окно1.Меню Копировать")
         Assert.Equal("Удален раздел; b. 2,", Clipboard.GetText())
         Click("Окно1.Меню Удалить")
-        Assert.Equal({"Добавлен; a. 1,"}, IO.File.ReadAllLines(DataPath("histor.log")))
+        Assert.Equal("Добавлен; a. 1," & vbCrLf, IO.File.ReadAllText(DataPath("histor.log")))
         Click("Окно1.Меню УдалитьВсе")
         Assert.Equal("", IO.File.ReadAllText(DataPath("histor.log")))
     End Sub

@@ -83,6 +83,16 @@ Public Class RegistryTests
     End Sub
 
     <Fact>
+    Public Sub TheRegistryItemLiftsTheEditorBanEachTime()
+        Const system As String = "HKCU\Software\Microsoft\Windows\CurrentVersion\Policies\system"
+        For Each time As Integer In {1, 2}
+            Reg("add " & system & " /v DisableRegistryTools /t REG_DWORD /d 1")
+            Click("Окно1.Меню1 Настройки Реестр")
+            Assert.Equal("0x0", Value(system, "DisableRegistryTools"))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SettingsRegistryRestartAndHelpStartTheirPrograms()
         Const policies As String = "HKCU\Software\Microsoft\Windows\CurrentVersion\Policies\"
         Reg("add " & policies & "system /v DisableRegistryTools /t REG_DWORD /d 1")
