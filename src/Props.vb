@@ -461,20 +461,20 @@ Public Class Props
         End Using
     End Function
 
-    ''' <summary>"key\\name": "\\" parts the key from the value name.</summary>
-    Public Function Existkey(ByVal path As Object) As String
+    ''' <summary>The value at "key\\name" ("\\" parts the key from the value name); Nothing if there is none.</summary>
+    Private Shared Function RegistryValue(ByVal path As Object) As Object
         Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
         Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
-            Return Da(found IsNot Nothing AndAlso found.GetValue(parts(1)) IsNot Nothing)
+            Return If(found Is Nothing, Nothing, found.GetValue(parts(1)))
         End Using
     End Function
 
+    Public Function Existkey(ByVal path As Object) As String
+        Return Da(RegistryValue(path) IsNot Nothing)
+    End Function
+
     Public Function Key(ByVal path As Object) As String
-        Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
-        Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
-            If found Is Nothing Then Return ""
-            Return CStr(If(found.GetValue(parts(1)), ""))
-        End Using
+        Return CStr(If(RegistryValue(path), ""))
     End Function
 
     ''' <summary>Writes the value; the kind "число" is a DWORD, any other a string.</summary>
