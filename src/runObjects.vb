@@ -50,29 +50,41 @@ Public Class runTl
         RaiseEvent Created(Me, EventArgs.Empty)
     End Sub
 
-    ''' <summary>Mono raises no RowHeaderMouseClick: a click on a row header makes the row current, then raises it.</summary>
+    ''' <summary>Mono raises no RowHeaderMouseClick: the click raises it, once the press has made the row current.</summary>
     Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
         MyBase.OnMouseClick(e)
         Dim hit As HitTestInfo = HitTest(e.X, e.Y)
         If hit.Type <> DataGridViewHitTestType.RowHeader Then Return
-        CurrentCell = Rows(hit.RowIndex).Cells(If(CurrentCell Is Nothing, 0, CurrentCell.ColumnIndex))
         Rows(hit.RowIndex).Selected = True
         OnRowHeaderMouseClick(New DataGridViewCellMouseEventArgs(-1, hit.RowIndex, e.X, e.Y, e))
     End Sub
 
     ' Mono ends an edit that a key, a mouse press or a new current cell ends with CellEndEdit before
     ' CellLeave; Windows raises CellLeave first. While such a move runs, CellEndEdit waits for the
-    ' CellLeave, or for the move's end.
+    ' CellLeave, or for the move's end. A row filled in the new-row line raises RowsAdded as the move
+    ' begins, while that row is current, as Windows raises it while the row is being filled. Mono then
+    ' makes the next new-row line current; that CellEnter waits, and goes unseen when the move goes on.
     Private moving As Integer
     Private endedEdit As DataGridViewCellEventArgs
+    Private newRowEdited As Boolean
+    Private newRowEnded As Boolean
+    Private enteredNewRow As DataGridViewCellEventArgs
 
     Private Sub Move(ByVal action As Action)
         moving += 1
         Try
+            If newRowEdited AndAlso IsCurrentCellInEditMode AndAlso CStr(CurrentCell.EditedFormattedValue) <> "" Then
+                newRowEdited = False
+                OnRowsAdded(New DataGridViewRowsAddedEventArgs(CurrentCell.RowIndex, 1))
+            End If
             action()
         Finally
             moving -= 1
-            If moving = 0 Then RaiseEndedEdit()
+            If moving = 0 Then
+                RaiseEndedEdit()
+                If enteredNewRow IsNot Nothing Then MyBase.OnCellEnter(enteredNewRow)
+                enteredNewRow = Nothing
+            End If
         End Try
     End Sub
 
@@ -88,8 +100,13 @@ Public Class runTl
         Return handled
     End Function
 
+    ''' <summary>A press on a row header makes that row current, ending an edit, as on Windows.</summary>
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-        Move(Sub() MyBase.OnMouseDown(e))
+        Move(Sub()
+                 Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+                 If hit.Type = DataGridViewHitTestType.RowHeader Then CurrentCell = Rows(hit.RowIndex).Cells(If(CurrentCell Is Nothing, 0, CurrentCell.ColumnIndex))
+                 MyBase.OnMouseDown(e)
+             End Sub)
     End Sub
 
     Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
@@ -98,14 +115,19 @@ Public Class runTl
         Return done
     End Function
 
+    Protected Overrides Sub OnCellEnter(ByVal e As DataGridViewCellEventArgs)
+        If newRowEnded Then enteredNewRow = e Else MyBase.OnCellEnter(e)
+        newRowEnded = False
+    End Sub
+
     Protected Overrides Sub OnCellLeave(ByVal e As DataGridViewCellEventArgs)
+        If enteredNewRow IsNot Nothing Then
+            enteredNewRow = Nothing
+            Return
+        End If
         MyBase.OnCellLeave(e)
         RaiseEndedEdit()
     End Sub
-
-    ' Mono raises no RowsAdded for a row the user fills in the new-row line. It comes once a value
-    ' typed there is committed, after the grid's own edit, since the handler reloads the table.
-    Private newRowEdited As Boolean
 
     Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
         newRowEdited = Rows(e.RowIndex).IsNewRow
@@ -113,14 +135,8 @@ Public Class runTl
     End Sub
 
     Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
-        If newRowEdited Then BeginInvoke(New MethodInvoker(Sub() RowFilled(e)))
-        newRowEdited = False
+        newRowEnded = moving > 0 AndAlso Rows(e.RowIndex).IsNewRow
         If moving > 0 Then endedEdit = e Else MyBase.OnCellEndEdit(e)
-    End Sub
-
-    ''' <summary>Mono shows the value put into the new-row line only once its edit is over.</summary>
-    Private Sub RowFilled(ByVal e As DataGridViewCellEventArgs)
-        If e.RowIndex < Rows.Count AndAlso CStr(If(Rows(e.RowIndex).Cells(e.ColumnIndex).Value, "")) <> "" Then OnRowsAdded(New DataGridViewRowsAddedEventArgs(e.RowIndex, 1))
     End Sub
 End Class
 

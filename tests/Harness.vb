@@ -46,16 +46,16 @@ Public Module Harness
         Return O("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
     End Function
 
-    ''' <summary>Runs the action, answering each modal window it opens with the next answer in turn.</summary>
+    ''' <summary>Runs the action, answering each modal window it opens with the next answer in turn; one past the answers is cancelled and fails the test.</summary>
     Public Sub Answer(ByVal action As Action, ByVal ParamArray answers As DialogResult())
         Dim pending As New Queue(Of DialogResult)(answers)
         Dim answered As New List(Of Form)
         Dim ticker As New Timer() With {.Interval = 50}
         AddHandler ticker.Tick, Sub()
                                     For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                        If open.Modal AndAlso Not answered.Contains(open) AndAlso pending.Count > 0 Then
+                                        If open.Modal AndAlso Not answered.Contains(open) Then
                                             answered.Add(open)
-                                            Press(open, pending.Dequeue())
+                                            Press(open, If(pending.Count > 0, pending.Dequeue(), DialogResult.Cancel))
                                         End If
                                     Next
                                 End Sub
@@ -65,7 +65,7 @@ Public Module Harness
         Finally
             ticker.Dispose()
         End Try
-        Assert.Empty(pending)
+        Assert.Equal(answers.Length, answered.Count)
     End Sub
 
     ''' <summary>Presses the window's button for the answer, or its accept button for OK.</summary>
@@ -95,7 +95,22 @@ Public Module Events
         If target.FindForm() IsNot Nothing Then target.FindForm().BringToFront()
         Application.DoEvents()
         Dim at As Point = target.PointToScreen(New Point(area.X + area.Width \ 2, area.Y + area.Height \ 2))
-        Process.Start("xdotool", "mousemove " & at.X & " " & at.Y & " click --repeat " & clicks & " --delay 80 1").WaitForExit()
+        Xdotool("mousemove " & at.X & " " & at.Y & " click --repeat " & clicks & " --delay 80 1")
+    End Sub
+
+    ''' <summary>
+    ''' Types the text into the table's new edit with the keyboard of the X display, then hands the key
+    ''' to the edit as the program's message loop hands it on (Application.DoEvents does not).
+    ''' </summary>
+    Public Sub KeyIn(ByVal grid As DataGridView, ByVal text As String, ByVal key As Keys)
+        Xdotool("type " & text)
+        grid.EditingControl.PreProcessMessage(Message.Create(grid.EditingControl.Handle, &H100, New IntPtr(key), IntPtr.Zero))
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Runs xdotool and lets the program handle what it did.</summary>
+    Private Sub Xdotool(ByVal command As String)
+        Process.Start("xdotool", command).WaitForExit()
         Dim until As Date = Date.Now.AddMilliseconds(500)
         While Date.Now < until
             Application.DoEvents()

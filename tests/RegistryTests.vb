@@ -34,9 +34,14 @@ Public Class RegistryTests
         Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Assert.Equal({"SZ", "по умолчанию"}, {O("Окно1.Таблица1").Props.Itemvalue(0, 4), O("Окно1.Таблица1").Props.Itemvalue(0, 5)})
 
+        grid.CurrentCell = grid.Rows(0).Cells(1)
+        Assert.True(grid.BeginEdit(True))
+        grid.EditingControl.Text = "Изменено"
         Answer(Sub() MouseClick(grid, grid.GetCellDisplayRectangle(-1, 2, False)), DialogResult.OK)
         Assert.Equal(2, grid.CurrentCell.RowIndex)
         Assert.StartsWith("Ошибка: Не удается найти", O("Окно1.ТекстДаные").Props.Text)
+        Click("Окно1.Инструмент Отмена")
+        Assert.Equal("Проверка", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
     End Sub
 
     <Fact>
