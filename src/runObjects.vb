@@ -186,6 +186,25 @@ Public Class runTPl
     Public MyObj As Object = Me
     Public Sub New()
         MyBase.New()
+        AddHandler OverflowButton.DropDown.Opening, Sub() ListOverflow(True)
+        AddHandler OverflowButton.DropDown.Closed, Sub() ListOverflow(False)
+    End Sub
+
+    ''' <summary>
+    ''' Mono lays out the overflow list as a flow of the items' strip sizes, yet draws each item with a
+    ''' menu's text margin. While the list is open, each item in it is as wide as the widest line with
+    ''' that margin, so it stands on a line of its own, clickable where its text stands; a separator
+    ''' shows as the line of the menus.
+    ''' </summary>
+    Private Sub ListOverflow(ByVal open As Boolean)
+        Const MenuMargin As Integer = 35
+        Dim width As Integer = Items.Cast(Of ToolStripItem).Max(Function(item) item.GetPreferredSize(Size.Empty).Width) + MenuMargin
+        For Each item As ToolStripItem In Items
+            Dim listed As Boolean = open AndAlso item.Placement = ToolStripItemPlacement.Overflow
+            If item.Text = "|" OrElse item.Text = "————" Then item.Text = If(listed, "————", "|")
+            item.AutoSize = Not listed
+            If listed Then item.Width = width
+        Next
     End Sub
 
     ''' <summary>

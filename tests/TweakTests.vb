@@ -25,6 +25,10 @@ Public Class TweakTests
         MouseClick(strip, strip.OverflowButton.Bounds)
         Assert.True(overflow.Visible)
         Assert.All(strip.Items.Cast(Of ToolStripItem), Sub(item) Assert.True(If(item.Placement = ToolStripItemPlacement.Main, strip, overflow).ClientRectangle.Contains(item.Bounds), item.Text))
+        ' The list is one column of items as wide as it, each on a line of its own.
+        Dim listed As ToolStripItem() = strip.Items.Cast(Of ToolStripItem).Where(Function(item) item.Placement = ToolStripItemPlacement.Overflow).ToArray()
+        Assert.Single(listed.Select(Function(item) item.Bounds.X & " " & item.Bounds.Width).Distinct())
+        Assert.Equal(listed.Length, listed.Select(Function(item) item.Bounds.Y).Distinct().Count())
         Dim tweak As ToolStripItem = O("Окно1.ИнструментТвик")
         Dim files As String() = NewFiles("tvik", Sub() Answer(Sub() MouseClick(overflow, tweak.Bounds), DialogResult.OK))
         Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Имя""=""значение""", Assert.Single(files))
