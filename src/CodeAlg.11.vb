@@ -94,10 +94,9 @@ Partial Module CodeAlg
                 'Отобразить себя или сообщение
                 RunProj.GetObjFromUniqName("_Полезные объекты._Показать сообщение").Props.Showmessage(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Trimall(RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text), "ок", "ошибка", "Keyroll")
             End If
-
-            ' This closes the click event record made at the start.
-            TimeSob.Zavershit()
         End If
+        ' This closes the click event record made at the start.
+        TimeSob.Zavershit()
     End Sub
 
 End Module

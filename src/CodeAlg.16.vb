@@ -7,11 +7,12 @@ Partial Module CodeAlg
     Public Sub Окно10Всплывающее_меню_Список_КопВсе0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Всплывающее_меню_Список_КопВсе0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim sobjpr As New PropertysSobyt(Окно10Всплывающее_меню_Список_КопВсе0.MyObj, e, Nothing, "Клик")
+        ' The item takes no click while the copy runs, as the loop below lets events in between rows.
+        RunProj.GetObjFromUniqName("Окно1.Всплывающее меню Список КопВсе").Props.Enabled = "Нет"
         RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Cleartable()
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value
         RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value = "0"
-        ' Runs until the target has as many rows as the source. If both counts match at the start,
-        ' the body never runs, and ПамятьСтроки stays "0" instead of being restored.
+        ' Runs until the target has as many rows as the source; ПамятьСтроки is restored after it.
         Do While returnBoolean(RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Rowscount <> RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rowscount)
             ' Lets the window process other events between copied rows.
             System.Windows.Forms.Application.DoEvents()
@@ -25,10 +26,11 @@ Partial Module CodeAlg
             RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value = RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Getnextrow(RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value, "вся таблица")
             ' UCase turns both counts into text, so this compares them as strings.
             If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rowscount) = UCase(RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Rowscount)) Then
-                RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value
                 Exit Do
             End If
         Loop
+        RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value
+        RunProj.GetObjFromUniqName("Окно1.Всплывающее меню Список КопВсе").Props.Enabled = "Да"
         RunProj.GetObjFromUniqName("Окно3.Окно3").Props.Show()
         sobjpr.Zavershit()
     End Sub

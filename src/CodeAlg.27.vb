@@ -27,7 +27,7 @@ Partial Module CodeAlg
             "- ", 2), "SELECT * FROM KEYROLL" & _
             RunProj.GetObjFromUniqName("Окно3.НадписьТаблица").Props.Text & _
             " WHERE " & RunProj.GetObjFromUniqName("Окно1.Список1").Props.Text & _
-            " LIKE " & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Putinquotes("%" & RunProj.GetObjFromUniqName("Окно1.ТекстЗапросов").Props.Text & "%"))
+            " LIKE ?", "%" & RunProj.GetObjFromUniqName("Окно1.ТекстЗапросов").Props.Text & "%")
 
             If returnBoolean(UCase(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Substring(RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Itemvalue(0, 0), 1, 1)) = UCase("")) Then
 

@@ -3,6 +3,8 @@ Public Sub Окно30Меню1_КопВсе0_Click(sender As Object, e As EventA
 ' Does nothing while isINITIALIZATED is set.
 If peremens.RunProj.isINITIALIZATED Then Exit Sub
 Dim SU As New PropertysSobyt(Окно30Меню1_КопВсе0.MyObj, e, Nothing, "Клик")
+' The item takes no click while the copy runs, as the loop below lets events in between rows.
+peremens.RunProj.GetObjFromUniqName("Окно3.Меню1 КопВсе").Props.Enabled = "Нет"
 ' ПамятьЗначение is the source row index in Таблица2 and starts at row 0.
 peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = "0"
 ' The stop count is both row counts minus one. For example, with 5 and 3 rows the loop ends once
@@ -18,6 +20,7 @@ If peremens.returnBoolean(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.�
 peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = peremens.toDouble(peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value) + peremens.toDouble("1")
 If peremens.returnBoolean(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rowscount) = UCase(peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value)) Then Exit Do
 Loop
+peremens.RunProj.GetObjFromUniqName("Окно3.Меню1 КопВсе").Props.Enabled = "Да"
 Окно10КнопкаОбновить0_Click(Окно10КнопкаОбновить0, Nothing)
 ' Closes the event opened with SU; the only exit before it is Exit Do.
 SU.Zavershit()

@@ -52,9 +52,12 @@ Partial Module CodeAlg
         ' Rows done minus rows remaining, divided by the displayed speed. For example, (1000 -
         ' 400) / 50 = 12.
         RunProj.GetObjFromUniqName("Progress.ПамятьСек").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Окно3.НадписьСтроки").Props.Text) - ToDouble(RunProj.GetObjFromUniqName("Окно3.НадписьОстаток").Props.Text)
-        RunProj.GetObjFromUniqName("Progress.ПамятьСек").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Progress.ПамятьСек").Props.Value) / ToDouble(RunProj.GetObjFromUniqName("Progress.НадписьСкорость").Props.Text)
-        ' "\" is integer division and drops the fraction, so 12 \ 12 = 1 and 23 \ 12 = 1.
-        RunProj.GetObjFromUniqName("Progress.НадписьЗначение").Props.Text = ToDouble(RunProj.GetObjFromUniqName("Progress.ПамятьСек").Props.Value) \ ToDouble("12")
+        ' With no rows in the last interval there is no speed to divide by, and the estimate stays.
+        If returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Progress.НадписьСкорость").Props.Text) <> ToDouble("0")) Then
+            RunProj.GetObjFromUniqName("Progress.ПамятьСек").Props.Value = ToDouble(RunProj.GetObjFromUniqName("Progress.ПамятьСек").Props.Value) / ToDouble(RunProj.GetObjFromUniqName("Progress.НадписьСкорость").Props.Text)
+            ' "\" is integer division and drops the fraction, so 12 \ 12 = 1 and 23 \ 12 = 1.
+            RunProj.GetObjFromUniqName("Progress.НадписьЗначение").Props.Text = ToDouble(RunProj.GetObjFromUniqName("Progress.ПамятьСек").Props.Value) \ ToDouble("12")
+        End If
         RunProj.GetObjFromUniqName("Progress.Панель 1").Props.Visible = "Да"
         RunProj.GetObjFromUniqName("Progress.Панель 1").Props.Bringtofront()
         a.Zavershit()

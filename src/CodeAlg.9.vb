@@ -31,8 +31,8 @@ Partial Module CodeAlg
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.SQLqueryinto("access", peremens.Papks(LCase("папка проекта")) & "Data\" & "access\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2), "UPDATE KEYROLL" & RunProj.GetObjFromUniqName("Окно3.НадписьТаблица").Props.Text & " SET " & RunProj.GetObjFromUniqName("Окно1.ПамятьТип").Props.Value & " = '" & Replace("" & RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(prMod.ParamyUp(peremens.MyZnak & "НОМЕР СТРОКИ"), RunProj.GetObjFromUniqName("Окно1.ПамятьСтолба").Props.Value), "'", "''") & "' WHERE № = " & RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value)
             Else
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(prMod.ParamyUp(peremens.MyZnak & "НОМЕР СТРОКИ"), 0) = peremens.ToDouble(prMod.ParamyUp(peremens.MyZnak & "НОМЕР СТРОКИ")) + peremens.ToDouble("1")
-                prMod.Zavershit()
             End If
+            prMod.Zavershit()
         End If
     End Sub
 End Module

@@ -31,9 +31,12 @@ Partial Module CodeAlg
         Dim ___Sobyt As New PropertysSobyt(Program0Надпись10.MyObj, e, Nothing, "Прорисовка")
         ' Order matters: the document length is stored first so the insert below lands at the end.
         ' For "Hi", the length is 2, so the signature goes after "i".
-        peremens.RunProj.GetObjFromUniqName("Program.ПамятьСимвол").Props.Value = peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Charslength(peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text)
-        ' The trailing ">" is what the tick handler waits for before it stops.
-        peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text = peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Insert(peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text, peremens.RunProj.GetObjFromUniqName("Program.ПамятьСимвол").Props.Value, "- " & peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Дата").Props.Today & ", TordaTro." & vbCrLf & "" & vbCrLf & ">")
+        ' The signature goes in once: a document that holds the end marker already has it.
+        If peremens.returnBoolean(peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Consistno(peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text, ">")) Then
+            peremens.RunProj.GetObjFromUniqName("Program.ПамятьСимвол").Props.Value = peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Charslength(peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text)
+            ' The trailing ">" is what the tick handler waits for before it stops.
+            peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text = peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Insert(peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text, peremens.RunProj.GetObjFromUniqName("Program.ПамятьСимвол").Props.Value, "- " & peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Дата").Props.Today & ", TordaTro." & vbCrLf & "" & vbCrLf & ">")
+        End If
         ___Sobyt.Zavershit()
     End Sub
 

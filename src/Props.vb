@@ -806,11 +806,12 @@ Public Class Props
         Return connection
     End Function
 
-    ''' <summary>The rows a query of the database selects.</summary>
-    Private Shared Function Selected(ByVal file As Object, ByVal sql As String) As List(Of Object())
+    ''' <summary>The rows a query of the database selects; the values given fill its "?" parameters in turn.</summary>
+    Private Shared Function Selected(ByVal file As Object, ByVal sql As String, ByVal ParamArray values As Object()) As List(Of Object())
         Dim rows As New List(Of Object())
         Using connection As IDbConnection = Database(file), command As IDbCommand = connection.CreateCommand()
             command.CommandText = sql
+            Bind(command, values)
             Using reader As IDataReader = command.ExecuteReader()
                 While reader.Read()
                     Dim row(reader.FieldCount - 1) As Object
@@ -833,22 +834,26 @@ Public Class Props
         Fill(rows)
     End Sub
 
-    ''' <summary>Fills this table with what the query selects (kind "access").</summary>
-    Public Sub SQLqueryselect(ByVal kind As Object, ByVal file As Object, ByVal sql As Object)
-        Fill(Selected(file, S(sql)))
+    ''' <summary>Fills this table with what the query selects (kind "access"); the values given fill its "?" parameters.</summary>
+    Public Sub SQLqueryselect(ByVal kind As Object, ByVal file As Object, ByVal sql As Object, ByVal ParamArray values As Object())
+        Fill(Selected(file, S(sql), values))
     End Sub
 
     ''' <summary>Runs a statement (kind "access"); the values given fill its "?" parameters in turn.</summary>
     Public Sub SQLqueryinto(ByVal kind As Object, ByVal file As Object, ByVal sql As Object, ByVal ParamArray values As Object())
         Using connection As IDbConnection = Database(file), command As IDbCommand = connection.CreateCommand()
             command.CommandText = S(sql)
-            For Each value As Object In values
-                Dim parameter As IDbDataParameter = command.CreateParameter()
-                parameter.Value = Un(value)
-                command.Parameters.Add(parameter)
-            Next
+            Bind(command, values)
             command.ExecuteNonQuery()
         End Using
+    End Sub
+
+    Private Shared Sub Bind(ByVal command As IDbCommand, ByVal values As Object())
+        For Each value As Object In values
+            Dim parameter As IDbDataParameter = command.CreateParameter()
+            parameter.Value = Un(value)
+            command.Parameters.Add(parameter)
+        Next
     End Sub
 #End Region
 

@@ -86,6 +86,11 @@ Public Class AccessTests
         Assert.True(CodeAlg.Окно30Окно30.Visible)
         Assert.Equal({"DisableRegistryTools", "DisableTaskMgr"}, {O("Окно3.Таблица2").Props.Itemvalue(0, 3), O("Окно3.Таблица2").Props.Itemvalue(1, 3)})
         CodeAlg.Окно30Окно30.Close()
+        TypeInto(grid, 1, 1, "Запретить ""regedit""")
+        O("Окно1.ТекстЗапросов").Props.Text = """regedit"""
+        Click("Окно1.КнопкаВывод")
+        Assert.Equal("DisableRegistryTools", O("Окно3.Таблица2").Props.Itemvalue(0, 3))
+        CodeAlg.Окно30Окно30.Close()
         O("Окно1.ТекстЗапросов").Props.Text = "нет такого"
         Click("Окно1.КнопкаВывод", DialogResult.OK)
         Assert.False(CodeAlg.Окно30Окно30.Visible)

@@ -16,6 +16,7 @@ Public Class ProgramTests
         End While
         Assert.StartsWith("Keyroll - менеджер твиков реестра Windows.", label.Text)
         Assert.EndsWith("- " & Date.Today.ToShortDateString() & ", TordaTro." & vbCrLf & vbCrLf & ".", label.Text)
+        Assert.Single(CStr(O("Program.Текстовый документ1").Props.Text).Split(">"c).Skip(1))
         Assert.True(CType(O("Program.Ссылка1"), Control).Visible)
         Assert.Equal(ContentAlignment.BottomCenter, label.ImageAlign)
         Assert.Equal("Data\ico\keyroll.ico", O("Program.Надпись1").Props.Image)

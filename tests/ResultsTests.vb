@@ -25,7 +25,20 @@ Public Class ResultsTests
         Click("Окно3.Меню1 Копировать")
         Assert.Equal("4", O("Окно1.Таблица1").Props.Getlastrow(""))
         Assert.Equal({"4", "Запретить редактор реестра", "", ""}, {0, 1, 3, 5}.Select(Function(c) CStr(O("Окно1.Таблица1").Props.Itemvalue(3, c))))
+        ' The item clicked again as the copy adds its first row: a copy that would not end is ended after 20 rows.
+        Dim copyAll As ToolStripItem = O("Окно3.Меню1 КопВсе"), clicked As Boolean
+        Dim again As DataGridViewRowsAddedEventHandler = Sub()
+                                                              If clicked AndAlso grid.Rows.Count > 20 Then O("Окно1.ПамятьПеременая").Props.Value = CStr(grid.Rows.Count)
+                                                              If clicked Then Return
+                                                              clicked = True
+                                                              CType(copyAll.Owner, ToolStripDropDown).Show(results, Point.Empty)
+                                                              MouseClick(copyAll.Owner, copyAll.Bounds)
+                                                              copyAll.Owner.Hide()
+                                                          End Sub
+        AddHandler grid.RowsAdded, again
         Click("Окно3.Меню1 КопВсе")
+        RemoveHandler grid.RowsAdded, again
+        Assert.True(clicked And copyAll.Enabled)
         Assert.Equal("7", O("Окно1.Таблица1").Props.Getlastrow(""))
         Assert.Equal("", O("Окно1.Таблица1").Props.Itemvalue(5, 3))
         Assert.Equal("NoDriveTypeAutoRun", O("Окно1.Таблица1").Props.Itemvalue(4, 3))

@@ -116,6 +116,9 @@ Public Class TweakTests
         O("Окно3.НадписьОстаток").Props.Text = "5"
         Raise(O("Progress.СекундомерСек"), "OnTick", EventArgs.Empty)
         Assert.Equal("2", O("Progress.НадписьЗначение").Props.Text)
+        Raise(O("Progress.Секундомер1"), "OnTick", EventArgs.Empty)
+        Raise(O("Progress.СекундомерСек"), "OnTick", EventArgs.Empty)
+        Assert.Equal({"0", "2"}, {O("Progress.НадписьСкорость").Props.Text, O("Progress.НадписьЗначение").Props.Text})
         Assert.True(CType(O("Progress.Панель 1"), Control).Visible)
         CType(O("Progress.Секундомер1"), Timer).Stop()
         CType(O("Progress.СекундомерСек"), Timer).Stop()
