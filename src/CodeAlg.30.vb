@@ -168,7 +168,7 @@ Partial Module CodeAlg
 
         ' On focus the list is reloaded from the history file only when its current items differ
         ' from the file contents.
-        If returnBoolean(GetObjFromUniqName("Окно1.Большой список1").Props.Items <> GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Openfile("\Data\histor.log", "по умолчанию")) Then
+        If returnBoolean(GetObjFromUniqName("Окно1.Большой список1").Props.Items <> GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Openfile(Papks(LCase("папка проекта")) & "\Data\histor.log", "по умолчанию")) Then
 
 
             GetObjFromUniqName("Окно1.Большой список1").Props.Items = GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Openfile(Papks(LCase("папка проекта")) & "\Data\histor.log", "по умолчанию")
