@@ -7,7 +7,7 @@ Partial Module CodeAlg
         If (peremens.RunProj.isINITIALIZATED) Then
             Return
         End If
-        Dim cs As New PropertysSobyt( Окно10КнопкаМой0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt( Окно10КнопкаМой0.MyObj, e, Nothing, "Клик")
 
 If ( returnBoolean( (RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) ) ) Then
   Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0,Nothing)
@@ -17,7 +17,7 @@ If ( returnBoolean( (RunProj.GetObjFromUniqName("Окно1.ГалочкаБаз�
   ' its earlier value here.
   If ( returnBoolean( UCase( RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0,0))  = UCase( "1 ") ) ) Then
     RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split( RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text , "- " , 2))
-    ' Leaving here skips the label updates below and cs.Zavershit().
+    ' Leaving here skips the label updates below and sobyt.Zavershit().
     Exit Sub
   Else
     RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text = "Таблица данных Access - my_list.accdb"
@@ -31,14 +31,14 @@ End If
  RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text
  RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаМой").Props.Text
  RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаМой").Props.Image
-      cs.Zavershit()
+      sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10КнопкаТест0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10КнопкаТест0.Click
         If (peremens.RunProj.isINITIALIZATED) Then
             Return
         End If
-        Dim cs As New PropertysSobyt( Окно10КнопкаТест0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt( Окно10КнопкаТест0.MyObj, e, Nothing, "Клик")
 
 If ( returnBoolean( (RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) ) ) Then
   Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0,Nothing)
@@ -58,7 +58,7 @@ End If
  RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text
  RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаТест").Props.Text
  RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаТест").Props.Image
-      cs.Zavershit()
+      sobyt.Zavershit()
     End Sub
 
 End Module

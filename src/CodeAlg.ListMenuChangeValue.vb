@@ -14,7 +14,7 @@ Partial Module CodeAlg
 
         If RunProj.isINITIALIZATED Then Exit Sub
 
-        Dim TimeSob As New PropertysSobyt(Окно10Всплывающее_меню_Список_Изменение0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Всплывающее_меню_Список_Изменение0.MyObj, e, Nothing, "Клик")
 
         Окно10КнопкаОбновить0_Click(Окно10КнопкаОбновить0, Nothing)
 
@@ -96,7 +96,7 @@ Partial Module CodeAlg
             End If
         End If
         ' This closes the click event record made at the start.
-        TimeSob.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 End Module

@@ -6,7 +6,7 @@ Partial Module CodeAlg
 #End Region
     Public Sub Окно10Всплывающее_меню_Список_КопВсе0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Всплывающее_меню_Список_КопВсе0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim sobjpr As New PropertysSobyt(Окно10Всплывающее_меню_Список_КопВсе0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Всплывающее_меню_Список_КопВсе0.MyObj, e, Nothing, "Клик")
         ' The item takes no click while the copy runs, as the loop below lets events in between rows.
         RunProj.GetObjFromUniqName("Окно1.Всплывающее меню Список КопВсе").Props.Enabled = "Нет"
         RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Cleartable()
@@ -32,6 +32,6 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value = RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value
         RunProj.GetObjFromUniqName("Окно1.Всплывающее меню Список КопВсе").Props.Enabled = "Да"
         RunProj.GetObjFromUniqName("Окно3.Окно3").Props.Show()
-        sobjpr.Zavershit()
+        sobyt.Zavershit()
     End Sub
 End Module

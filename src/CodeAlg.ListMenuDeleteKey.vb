@@ -3,7 +3,7 @@ Partial Module CodeAlg
         ' Returns while RunProj.isINITIALIZATED is set, so a click raised in that state does
         ' nothing.
         If RunProj.isINITIALIZATED Then Return
-        Dim ATekSoure As New PropertysSobyt(Окно10Всплывающее_меню_Список_УдалитьРаздел0.MyObj, e, Nothing, "Клик") 'код №2001
+        Dim sobyt As New PropertysSobyt(Окно10Всплывающее_меню_Список_УдалитьРаздел0.MyObj, e, Nothing, "Клик") 'код №2001
 
         Окно10КнопкаОбновить0_Click(Окно10КнопкаОбновить0, Nothing)
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value = RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text & ". " & RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Selecteditemsvalue 'код №2002
@@ -28,7 +28,7 @@ Partial Module CodeAlg
                 If returnBoolean(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Indexofignorecase(RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text,"Ошибка",1) <> "0") Then 'код №1702
                     If returnBoolean(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Indexofignorecase(RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text,"REG DELETE",1) <> "0") Then 'код №1702
                         RunProj.GetObjFromUniqName("_Полезные объекты._Показать сообщение").Props.Showmessage(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Line(RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text,1), "ок", "ошибка","KeyRoll") 'код №2300
-                        ' This jump passes over ATekSoure.Zavershit.
+                        ' This jump passes over sobyt.Zavershit.
                         GoTo Конец
                     Else 'код №1702
                         RunProj.GetObjFromUniqName("_Полезные объекты._Показать сообщение").Props.Showmessage(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Trimall(RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text), "ок", "ошибка","Keyroll") 'код №2300
@@ -38,7 +38,7 @@ Partial Module CodeAlg
         End If 'код №1702
 
 
-        ATekSoure.Zavershit() 'код №2000
+        sobyt.Zavershit() 'код №2000
 Конец:  'код №1000
     End Sub
 End Module

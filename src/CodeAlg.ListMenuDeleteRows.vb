@@ -7,7 +7,7 @@ Partial Module CodeAlg
     Public Sub Окно10Всплывающее_меню_Список_СтрокаDell0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Всплывающее_меню_Список_СтрокаDell0.Click
         If RunProj.isINITIALIZATED Then
         Else
-            Dim myTag As New PropertysSobyt(Окно10Всплывающее_меню_Список_СтрокаDell0.MyObj, e, Nothing, "Клик")
+            Dim sobyt As New PropertysSobyt(Окно10Всплывающее_меню_Список_СтрокаDell0.MyObj, e, Nothing, "Клик")
 
             RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value = RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rowscount
 
@@ -27,7 +27,7 @@ Partial Module CodeAlg
             End If
 
 
-            myTag.Zavershit()
+            sobyt.Zavershit()
         End If
 
     End Sub
@@ -38,7 +38,7 @@ Partial Module CodeAlg
     Public Sub Окно10Всплывающее_меню_Список_УдлВсе0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Всплывающее_меню_Список_УдлВсе0.Click
         If RunProj.isINITIALIZATED Then
         Else
-            Dim myTag As New PropertysSobyt(Окно10Всплывающее_меню_Список_УдлВсе0.MyObj, e, Nothing, "Клик")
+            Dim sobyt As New PropertysSobyt(Окно10Всплывающее_меню_Список_УдлВсе0.MyObj, e, Nothing, "Клик")
 
 
             If returnBoolean(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Indexofignorecase(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "Access", 1) <> "0") Then
@@ -49,7 +49,7 @@ Partial Module CodeAlg
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Cleartable()
             End If
 
-            myTag.Zavershit()
+            sobyt.Zavershit()
         End If
 
     End Sub

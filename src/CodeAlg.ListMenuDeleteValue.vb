@@ -5,7 +5,7 @@ Partial Module CodeAlg
  Sub Окно10Всплывающее_меню_Список_УдалитьПараметр0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Всплывающее_меню_Список_УдалитьПараметр0.Click
   ' Events raised while the project is still initializing are ignored.
   If RunProj.isINITIALIZATED Then Exit Sub
-  Dim objs As New PropertysSobyt(Окно10Всплывающее_меню_Список_УдалитьПараметр0.MyObj, e, Nothing, "Клик")
+  Dim sobyt As New PropertysSobyt(Окно10Всплывающее_меню_Список_УдалитьПараметр0.MyObj, e, Nothing, "Клик")
 
   Окно10КнопкаОбновить0_Click(Окно10КнопкаОбновить0, Nothing)
 
@@ -44,7 +44,7 @@ Partial Module CodeAlg
    End If
   End If
 
-  objs.Zavershit()
+  sobyt.Zavershit()
  End Sub
 
 End Module

@@ -7,7 +7,7 @@ Partial Module CodeAlg
 
     Public Sub Окно10Всплывающее_меню_Список_Реестр0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Всплывающее_меню_Список_Реестр0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim g As New PropertysSobyt(Окно10Всплывающее_меню_Список_Реестр0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Всплывающее_меню_Список_Реестр0.MyObj, e, Nothing, "Клик")
         ' From here on a failing step is skipped and the next one still runs, so Zavershit is
         ' always reached.
         On Error Resume Next
@@ -60,6 +60,6 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("_Полезные объекты._Система").Props.Run("regedit.exe", "-m")
         RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = ""
 
-        g.Zavershit()
+        sobyt.Zavershit()
     End Sub
 End Module

@@ -6,7 +6,7 @@ Partial Module CodeAlg
         ' or load anything.
         If RunProj.isINITIALIZATED Then Exit Sub
 
-        Dim PropyObj As New PropertysSobyt(Окно10Меню_УдалитьВсе0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню_УдалитьВсе0.MyObj, e, Nothing, "Клик")
 
         RunProj.GetObjFromUniqName("Окно1.Большой список1").Props.Clear()
 
@@ -15,7 +15,7 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Saveinfile(Papks(LCase("папка проекта")) & "Data\histor.log", RunProj.GetObjFromUniqName("Окно1.Большой список1").Props.Items, "по умолчанию")
 
 
-        PropyObj.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 
@@ -23,7 +23,7 @@ Partial Module CodeAlg
 
         If RunProj.isINITIALIZATED Then Exit Sub
 
-        Dim PropyObj As New PropertysSobyt(Окно10КнопкаОбновить0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаОбновить0.MyObj, e, Nothing, "Клик")
 
         RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = ""
         RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value = ""
@@ -34,27 +34,27 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text = ""
         RunProj.GetObjFromUniqName("Окно1.Текстовый документReg").Props.Text = ""
 
-        PropyObj.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10КнопкаТаблПров0_Click(sender As Object, e As EventArgs) Handles Окно10КнопкаТаблПров0.Click
 
         If RunProj.isINITIALIZATED Then Exit Sub
 
-        Dim PropyObj As New PropertysSobyt(Окно10КнопкаТаблПров0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаТаблПров0.MyObj, e, Nothing, "Клик")
 
         ' Marker cell written before an Access load; later code compares cell (0,0) against "1 "
         ' to see whether the load replaced it.
         RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0) = "1 "
 
-        PropyObj.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10КнопкаЗащита0_Click(sender As Object, e As EventArgs) Handles Окно10КнопкаЗащита0.Click
 
         If RunProj.isINITIALIZATED Then Exit Sub
 
-        Dim PropyObj As New PropertysSobyt(Окно10КнопкаЗащита0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаЗащита0.MyObj, e, Nothing, "Клик")
         If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) = True Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL1")
@@ -79,14 +79,14 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаЗащита").Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаЗащита").Props.Image
 
-        PropyObj.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Public Sub Окно10КнопкаПроводник0_Click(sender As Object, e As EventArgs) Handles Окно10КнопкаПроводник0.Click
 
         If RunProj.isINITIALIZATED Then Exit Sub
 
-        Dim PropyObj As New PropertysSobyt(Окно10КнопкаПроводник0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаПроводник0.MyObj, e, Nothing, "Клик")
 
         ' Same flow as the protection button, but with table KEYROLL2 and the Explorer RTF file.
         If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) = True Then
@@ -109,7 +109,7 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаПроводник").Props.Image
 
 
-        PropyObj.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 

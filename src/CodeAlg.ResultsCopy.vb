@@ -6,13 +6,13 @@ Partial Module CodeAlg
     ''' strings.
     ''' </summary>
     Public Sub Окно30Меню1_Копировать0_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Окно30Меню1_Копировать0.Click
-        ' Returning here skips the copy and never creates All, so Zavershit is not called.
+        ' Returning here skips the copy and never creates sobyt, so Zavershit is not called.
         If RunProj.isINITIALIZATED Then
             Return
         End If
 
         '---------------
-        Dim All As New PropertysSobyt(Окно30Меню1_Копировать0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно30Меню1_Копировать0.MyObj, e, Nothing, "Клик")
         '---------------
 
         CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Rowsadd(ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Getlastrow("вся таблица")) + ToDouble("1"), CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Itemvalue(CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Selectedrows, 1), CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Itemvalue(CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Selectedrows, 2), CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Itemvalue(CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Selectedrows, 3), "", "")
@@ -22,7 +22,7 @@ Partial Module CodeAlg
         End If
 
         '---------------
-        All.Zavershit()
+        sobyt.Zavershit()
         '---------------
     End Sub
 

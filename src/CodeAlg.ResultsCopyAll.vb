@@ -2,7 +2,7 @@ Partial Module CodeAlg
 Public Sub Окно30Меню1_КопВсе0_Click(sender As Object, e As EventArgs) Handles Окно30Меню1_КопВсе0.Click
 ' Does nothing while isINITIALIZATED is set.
 If peremens.RunProj.isINITIALIZATED Then Exit Sub
-Dim SU As New PropertysSobyt(Окно30Меню1_КопВсе0.MyObj, e, Nothing, "Клик")
+Dim sobyt As New PropertysSobyt(Окно30Меню1_КопВсе0.MyObj, e, Nothing, "Клик")
 ' The item takes no click while the copy runs, as the loop below lets events in between rows.
 peremens.RunProj.GetObjFromUniqName("Окно3.Меню1 КопВсе").Props.Enabled = "Нет"
 ' ПамятьЗначение is the source row index in Таблица2 and starts at row 0.
@@ -22,8 +22,8 @@ If peremens.returnBoolean(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.�
 Loop
 peremens.RunProj.GetObjFromUniqName("Окно3.Меню1 КопВсе").Props.Enabled = "Да"
 Окно10КнопкаОбновить0_Click(Окно10КнопкаОбновить0, Nothing)
-' Closes the event opened with SU; the only exit before it is Exit Do.
-SU.Zavershit()
+' Closes the event opened with sobyt; the only exit before it is Exit Do.
+sobyt.Zavershit()
 End Sub
 
 End Module

@@ -3,7 +3,7 @@ Partial Module CodeAlg
     Public Sub Окно10КнопкаВывод0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10КнопкаВывод0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
 
-        Dim sb As PropertysSobyt = New PropertysSobyt(Окно10КнопкаВывод0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As PropertysSobyt = New PropertysSobyt(Окно10КнопкаВывод0.MyObj, e, Nothing, "Клик")
 
         'Процедура обработки события'
 
@@ -48,7 +48,7 @@ Partial Module CodeAlg
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Searchwithselect(RunProj.GetObjFromUniqName("Окно1.ТекстЗапросов").Props.Text, "Да", "Да", 0, 0)
 
         End If
-        sb.Zavershit()
+        sobyt.Zavershit()
         'Конечный код процедуры'
 
     End Sub

@@ -5,7 +5,7 @@ Partial Module CodeAlg
         ' acts during that phase.
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню1_Настройки_Реестр0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню1_Настройки_Реестр0.MyObj, e, Nothing, "Клик")
 
         ' A failing registry or process call is skipped and the next line runs, so the steps below
         ' still run after earlier ones fail.
@@ -38,60 +38,60 @@ Partial Module CodeAlg
 
         GetObjFromUniqName("_Полезные объекты._Система").Props.Run("regedit.exe", "")
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню1_Помощь_Подробно0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню1_Помощь_Подробно0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню1_Помощь_Подробно0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню1_Помощь_Подробно0.MyObj, e, Nothing, "Клик")
 
         ' Passing the address to explorer opens it in the default browser.
         GetObjFromUniqName("_Полезные объекты._Система").Props.Run("explorer", "http://www.vendor.example/index/keyroll_3/0-36")
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню1_Помощь_Напроект0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню1_Помощь_Напроект0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню1_Помощь_Напроект0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню1_Помощь_Напроект0.MyObj, e, Nothing, "Клик")
 
         GetObjFromUniqName("_Полезные объекты._Система").Props.Run("explorer", "http://yasobe.ru/na/keyroll#form_submit")
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню1_Помощь_База0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню1_Помощь_База0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню1_Помощь_База0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню1_Помощь_База0.MyObj, e, Nothing, "Клик")
 
         GetObjFromUniqName("_Полезные объекты._Система").Props.Run("explorer.exe", "http://www.vendor.example/index/keyroll_baza_dannykh_reestra/0-37")
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню1_Помощь_Клавиши0_Created(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню1_Помощь_Клавиши0.Created
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню1_Помощь_Клавиши0.MyObj, e, Nothing, "Создание")
+        Dim sobyt As New PropertysSobyt(Окно10Меню1_Помощь_Клавиши0.MyObj, e, Nothing, "Создание")
 
         ' Creating the Клавиши menu item also makes Окно1 visible.
         GetObjFromUniqName("Окно1.Окно1").Props.Visible = "Да"
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню1_Помощь_Клавиши0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню1_Помощь_Клавиши0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню1_Помощь_Клавиши0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню1_Помощь_Клавиши0.MyObj, e, Nothing, "Клик")
 
         ' The Program form's closing handler is called directly with Nothing as its event args,
         ' before the form is shown again.
@@ -103,14 +103,14 @@ Partial Module CodeAlg
 
         GetObjFromUniqName("Program.Program").Props.Show()
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню1_Помощь_О_програме0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню1_Помощь_О_програме0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню1_Помощь_О_програме0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню1_Помощь_О_програме0.MyObj, e, Nothing, "Клик")
 
         ' Like the Клавиши item, this runs the closing handler first. Opacity is left as is and
         ' Секундомер1 is started after Show.
@@ -122,49 +122,49 @@ Partial Module CodeAlg
 
         GetObjFromUniqName("Program.Секундомер1").Props.Start()
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10НадписьKeyroll0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10НадписьKeyroll0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10НадписьKeyroll0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10НадписьKeyroll0.MyObj, e, Nothing, "Клик")
 
         ' Clicking the label hides it.
         GetObjFromUniqName("Окно1.НадписьKeyroll").Props.Visible = "Нет"
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10НадписьKeyroll0_Mouseenter(sender As Object, e As System.EventArgs) _
     Handles Окно10НадписьKeyroll0.MouseEnter
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10НадписьKeyroll0.MyObj, e, Nothing, "Наведение курсора")
+        Dim sobyt As New PropertysSobyt(Окно10НадписьKeyroll0.MyObj, e, Nothing, "Наведение курсора")
 
         ' On hover the image moves to the left, and leaving restores it to the centre.
         GetObjFromUniqName("Окно1.НадписьKeyroll").Props.Imagealign = "слева"
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10НадписьKeyroll0_Mouseleave(sender As Object, e As System.EventArgs) _
     Handles Окно10НадписьKeyroll0.MouseLeave
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10НадписьKeyroll0.MyObj, e, Nothing, "Отведение курсора")
+        Dim sobyt As New PropertysSobyt(Окно10НадписьKeyroll0.MyObj, e, Nothing, "Отведение курсора")
 
         GetObjFromUniqName("Окно1.НадписьKeyroll").Props.Imagealign = "центр"
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Большой_список10_Gotfocus(sender As Object, e As System.EventArgs) _
     Handles Окно10Большой_список10.GotFocus
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Большой_список10.MyObj, e, Nothing, "Получение фокуса")
+        Dim sobyt As New PropertysSobyt(Окно10Большой_список10.MyObj, e, Nothing, "Получение фокуса")
 
         ' On focus the list is reloaded from the history file only when its current items differ
         ' from the file contents.
@@ -181,38 +181,38 @@ Partial Module CodeAlg
     Handles Окно10Большой_список10.SelectedIndexChanged
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Большой_список10.MyObj, e, Nothing, "Изменение выбранной записи")
+        Dim sobyt As New PropertysSobyt(Окно10Большой_список10.MyObj, e, Nothing, "Изменение выбранной записи")
 
         ' Selecting a history entry copies it into the path box.
         GetObjFromUniqName("Окно1.ТекстПуть").Props.Text = GetObjFromUniqName("Окно1.Большой список1").Props.Text
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню_Копировать0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню_Копировать0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню_Копировать0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню_Копировать0.MyObj, e, Nothing, "Клик")
 
         ' Copies the selected history entry to the clipboard.
         GetObjFromUniqName("_Полезные объекты._Система").Props.Clipboardtext = GetObjFromUniqName("Окно1.Большой список1").Props.Selecteditem
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
     Sub Окно10Меню_Удалить0_Click(sender As Object, e As System.EventArgs) _
     Handles Окно10Меню_Удалить0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         ''''' Старт блока 
-        Dim Зм_Свойства As New PropertysSobyt(Окно10Меню_Удалить0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Меню_Удалить0.MyObj, e, Nothing, "Клик")
 
         ' The entry is removed first and the whole list is then written back. This order keeps
         ' histor.log equal to the list after a delete.
         GetObjFromUniqName("Окно1.Большой список1").Props.Itemsremove(GetObjFromUniqName("Окно1.Большой список1").Props.Selecteditem)
         GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Saveinfile(Papks(LCase("папка проекта")) & "\Data\histor.log", GetObjFromUniqName("Окно1.Большой список1").Props.Items, "по умолчанию")
 
-        Зм_Свойства.Zavershit()
+        sobyt.Zavershit()
         ''''' Финиш блока 
     End Sub
 

@@ -4,7 +4,7 @@ Partial Module CodeAlg
     Public Sub Окно10Таблица10_Created(sender As Object, e As EventArgs) Handles Окно10Таблица10.Created
         ' Skipped while the project is still initializing.
         If RunProj.isINITIALIZATED = True Then Exit Sub
-        Dim id_Code As New PropertysSobyt(Окно10Таблица10.MyObj, e, Nothing, "Создание")
+        Dim sobyt As New PropertysSobyt(Окно10Таблица10.MyObj, e, Nothing, "Создание")
 
         ' recent.ini is read as cp866. Its fields are separated by ";": path, then the field used
         ' for the Access key and label, then caption, then icon.
@@ -41,6 +41,6 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Текстовый документReg").Props.Text, ";", 4)
         ' Closes the event context opened for "Создание". The early exit for a missing file
         ' returns before this line.
-        id_Code.Zavershit()
+        sobyt.Zavershit()
     End Sub
 End Module

@@ -9,7 +9,7 @@ Partial Module CodeAlg
         If RunProj.isINITIALIZATED Then
             Exit Sub
         End If
-        Dim g As PropertysSobyt = New PropertysSobyt(Окно10Таблица10.MyObj, e, Nothing, "Клик по заголовку строки")
+        Dim sobyt As PropertysSobyt = New PropertysSobyt(Окно10Таблица10.MyObj, e, Nothing, "Клик по заголовку строки")
         ' From here on, a failed step does not stop the handler. Execution goes on with the next
         ' statement.
         On Error Resume Next
@@ -95,7 +95,7 @@ Partial Module CodeAlg
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value, 5) = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text, RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value, 4), 2)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value, 5) = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Trimall(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value, 5))
         End If
-        g.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 End Module

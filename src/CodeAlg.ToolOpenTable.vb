@@ -3,7 +3,7 @@ Partial Module CodeAlg
     Public Sub Окно10Инструмент_ОткрытьТаблицу0_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Окно10Инструмент_ОткрытьТаблицу0.Click
         ' While isINITIALIZATED is set, the click does nothing.
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim _SrcThis As New PropertysSobyt(Окно10Инструмент_ОткрытьТаблицу0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10Инструмент_ОткрытьТаблицу0.MyObj, e, Nothing, "Клик")
 
         ' The save check runs only when searching the window title for "Access" returns 0.
         If returnBoolean(UCase(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Indexofignorecase(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "Access", 1)) = UCase("0")) Then
@@ -44,7 +44,7 @@ Partial Module CodeAlg
             End If
         End If
 
-        _SrcThis.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 End Module

@@ -1,7 +1,7 @@
 Partial Module CodeAlg
     Public Sub Окно10ИнструментКустСохранить0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10ИнструментКустСохранить0.Click
         If RunProj.isINITIALIZATED = True Then Return
-        Dim TP As New PropertysSobyt(Окно10ИнструментКустСохранить0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10ИнструментКустСохранить0.MyObj, e, Nothing, "Клик")
         'сохраняем куст
         RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Text = RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Splitcount(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно1.ПамятьСтроки").Props.Value, 2), "\")
         ' Окно2.Окно2 text still holds the part count from the line above and is passed to Split
@@ -32,6 +32,6 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Text = ""
         'обновляем
         Окно10КнопкаОбновить0_Click(Окно10КнопкаОбновить0, Nothing)
-        TP.Zavershit()
+        sobyt.Zavershit()
     End Sub
 End Module

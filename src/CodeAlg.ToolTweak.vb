@@ -8,7 +8,7 @@ Partial Module CodeAlg
         If RunProj.isINITIALIZATED Then
             Exit Sub
         End If
-        Dim g As New PropertysSobyt(Окно10ИнструментТвик0.MyObj, e, , "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10ИнструментТвик0.MyObj, e, , "Клик")
         ' Окно2.Окно2 holds the target .reg path for the rest of this handler. It is built as the
         ' project folder plus Data\tvik\tvik_<random>.reg.
         RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Text = Papks.Item(LCase("папка проекта")) & "Data\tvik\" & "tvik_" & RandomNumber(100000000) & ".reg"
@@ -79,7 +79,7 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно2.Окно2").Props.Text = ""
         RunProj.GetObjFromUniqName("Окно1.ТекстДаные").Props.Text = RunProj.GetObjFromUniqName("_Полезные объекты._Система").Props.Runwithresult("reg.exe", "delete HKEY_CURRENT_USER\keyroll /f", "cp866")
         Окно10КнопкаОбновить0_Click(Окно10КнопкаОбновить0, Nothing)
-        g.Zavershit()
+        sobyt.Zavershit()
     End Sub
     
 

@@ -1,8 +1,8 @@
 Partial Module CodeAlg
     Public Sub Окно10Инструмент_Отмена0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10Инструмент_Отмена0.Click
 If peremens.RunProj.isINITIALIZATED = True Then Exit Sub
-Dim _Cob As PropertysSobyt
-_Cob = New PropertysSobyt(Окно10Инструмент_Отмена0.MyObj, e, Nothing, "Клик")
+Dim sobyt As PropertysSobyt
+sobyt = New PropertysSobyt(Окно10Инструмент_Отмена0.MyObj, e, Nothing, "Клик")
 
 If returnBoolean(ToDouble(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rowscount) < ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value)) Then
 If returnBoolean(UCase(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Indexofignorecase(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "Access", 1)) = UCase("0")) Then 'проверка где сохранять
@@ -36,7 +36,7 @@ RunProj.GetObjFromUniqName("Окно1.ПамятьОтмена").Props.Value
 End If
 
 End If
-_Cob.Zavershit()
+sobyt.Zavershit()
 End Sub
 
     ''' <summary>
@@ -45,8 +45,8 @@ End Sub
     ''' </summary>
     Public Sub Окно10Инструмент_Вперед0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10Инструмент_Вперед0.Click
 If peremens.RunProj.isINITIALIZATED = True Then Exit Sub
-Dim _Cob As PropertysSobyt
-_Cob = New PropertysSobyt(Окно10Инструмент_Вперед0.MyObj, e, Nothing, "Клик")
+Dim sobyt As PropertysSobyt
+sobyt = New PropertysSobyt(Окно10Инструмент_Вперед0.MyObj, e, Nothing, "Клик")
 
 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue( _
 RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value, _
@@ -59,6 +59,6 @@ Papks(LCase("папка проекта")) & "Data\access\" & RunProj.GetObjFromU
 "UPDATE KEYROLL" & RunProj.GetObjFromUniqName("Окно3.НадписьТаблица").Props.Text & " SET " & RunProj.GetObjFromUniqName("Окно1.ПамятьТип").Props.Value & " = ? WHERE № = ?", _
 RunProj.GetObjFromUniqName("Окно1.ПамятьВперед").Props.Value, ToDouble(RunProj.GetObjFromUniqName("Окно1.ПамятьПеременая").Props.Value) + ToDouble("1"))
 End If
-_Cob.Zavershit()
+sobyt.Zavershit()
 End Sub
 End Module
