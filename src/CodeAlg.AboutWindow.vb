@@ -4,7 +4,7 @@ Partial Module CodeAlg
         ' Every handler returns at once while the project is initializing, so events raised during
         ' setup change nothing.
         If peremens.RunProj.isINITIALIZATED Then Exit Sub
-        Dim ___Sobyt As New PropertysSobyt(Program0Секундомер10.MyObj, e, Nothing, "Тикнул")
+        Dim sobyt As New PropertysSobyt(Program0Секундомер10.MyObj, e, Nothing, "Тикнул")
         ' The position counter advances by one per tick. The stored value is converted to a number
         ' before adding.
         peremens.RunProj.GetObjFromUniqName("Program.ПамятьНомер").Props.Value = peremens.ToDouble(peremens.RunProj.GetObjFromUniqName("Program.ПамятьНомер").Props.Value) + peremens.ToDouble("1")
@@ -23,12 +23,12 @@ Partial Module CodeAlg
             peremens.RunProj.GetObjFromUniqName("Program.Надпись1").Props.Imagealign = "низ"
             peremens.RunProj.GetObjFromUniqName("Program.Ссылка1").Props.Visible = "Да"
         End If
-        ___Sobyt.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Sub Program0Надпись10_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Program0Надпись10.Paint
         If peremens.RunProj.isINITIALIZATED Then Exit Sub
-        Dim ___Sobyt As New PropertysSobyt(Program0Надпись10.MyObj, e, Nothing, "Прорисовка")
+        Dim sobyt As New PropertysSobyt(Program0Надпись10.MyObj, e, Nothing, "Прорисовка")
         ' Order matters: the document length is stored first so the insert below lands at the end.
         ' For "Hi", the length is 2, so the signature goes after "i".
         ' The signature goes in once: a document that holds the end marker already has it.
@@ -37,35 +37,35 @@ Partial Module CodeAlg
             ' The trailing ">" is what the tick handler waits for before it stops.
             peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text = peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Insert(peremens.RunProj.GetObjFromUniqName("Program.Текстовый документ1").Props.Text, peremens.RunProj.GetObjFromUniqName("Program.ПамятьСимвол").Props.Value, "- " & peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Дата").Props.Today & ", TordaTro." & vbCrLf & "" & vbCrLf & ">")
         End If
-        ___Sobyt.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Sub Program0КнопкаВыкл0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Program0КнопкаВыкл0.Click
         If peremens.RunProj.isINITIALIZATED Then Exit Sub
-        Dim ___Sobyt As New PropertysSobyt(Program0КнопкаВыкл0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Program0КнопкаВыкл0.MyObj, e, Nothing, "Клик")
         peremens.RunProj.GetObjFromUniqName("Program.Program").Props.Close()
-        ___Sobyt.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Sub Program0НадписьКлава20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Program0НадписьКлава20.Click
         If peremens.RunProj.isINITIALIZATED Then Exit Sub
-        Dim ___Sobyt As New PropertysSobyt(Program0НадписьКлава20.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Program0НадписьКлава20.MyObj, e, Nothing, "Клик")
         peremens.RunProj.GetObjFromUniqName("Program.Program").Props.Formborderstyle = "фиксированное окно инструментов"
-        ___Sobyt.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Sub Program0НадписьКлава20_Created(ByVal sender As Object, ByVal e As System.EventArgs) Handles Program0НадписьКлава20.Created
         If peremens.RunProj.isINITIALIZATED Then Exit Sub
-        Dim ___Sobyt As New PropertysSobyt(Program0НадписьКлава20.MyObj, e, Nothing, "Создание")
+        Dim sobyt As New PropertysSobyt(Program0НадписьКлава20.MyObj, e, Nothing, "Создание")
         peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Delete("\Data\recent.ini")
-        ___Sobyt.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Sub Program0НадписьКлава0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Program0НадписьКлава0.Click
         If peremens.RunProj.isINITIALIZATED Then Exit Sub
-        Dim ___Sobyt As New PropertysSobyt(Program0НадписьКлава0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Program0НадписьКлава0.MyObj, e, Nothing, "Клик")
         peremens.RunProj.GetObjFromUniqName("Program.Program").Props.Formborderstyle = "фиксированное окно инструментов"
-        ___Sobyt.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 End Module

@@ -3,7 +3,7 @@ Partial Module CodeAlg
     Public Sub Окно10КнопкаКомпьютер0_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Окно10КнопкаКомпьютер0.Click
         ' Clicks are ignored while RunProj.isINITIALIZATED is set.
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim oSobPriSobytii As New PropertysSobyt(Окно10КнопкаКомпьютер0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаКомпьютер0.MyObj, e, Nothing, "Клик")
         If returnBoolean((RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза")).Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL5")
@@ -29,13 +29,13 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = (RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы")).Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = (RunProj.GetObjFromUniqName("Окно1.КнопкаКомпьютер")).Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = (RunProj.GetObjFromUniqName("Окно1.КнопкаКомпьютер")).Props.Image
-        oSobPriSobytii.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 
     Public Sub Окно10КнопкаEnternet0_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Окно10КнопкаEnternet0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim oSobPriSobytii As New PropertysSobyt(Окно10КнопкаEnternet0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаEnternet0.MyObj, e, Nothing, "Клик")
         If returnBoolean((RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза")).Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL6")
@@ -56,6 +56,6 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = (RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы")).Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = (RunProj.GetObjFromUniqName("Окно1.КнопкаEnternet")).Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = (RunProj.GetObjFromUniqName("Окно1.КнопкаEnternet")).Props.Image
-        oSobPriSobytii.Zavershit()
+        sobyt.Zavershit()
     End Sub
 End Module

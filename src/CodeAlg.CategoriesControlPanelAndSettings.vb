@@ -7,7 +7,7 @@ Partial Module CodeAlg
     Public Sub Окно10КнопкаПаналь0_Click(sender As Object, e As EventArgs) Handles Окно10КнопкаПаналь0.Click
         ' Clicks raised while isINITIALIZATED is set are ignored.
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim cSob As New PropertysSobyt(Окно10КнопкаПаналь0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаПаналь0.MyObj, e, Nothing, "Клик")
         If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL7")
@@ -33,7 +33,7 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаПаналь").Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаПаналь").Props.Image
 
-        cSob.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     ''' <summary>
@@ -41,7 +41,7 @@ Partial Module CodeAlg
     ''' </summary>
     Public Sub Окно10КнопкаНастройка0_Click(sender As Object, e As EventArgs) Handles Окно10КнопкаНастройка0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim cSob As New PropertysSobyt(Окно10КнопкаНастройка0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаНастройка0.MyObj, e, Nothing, "Клик")
         If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL8")
@@ -63,6 +63,6 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаНастройка").Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаНастройка").Props.Image
 
-        cSob.Zavershit()
+        sobyt.Zavershit()
     End Sub
 End Module

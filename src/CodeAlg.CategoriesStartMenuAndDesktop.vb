@@ -13,7 +13,7 @@ Partial Module CodeAlg
     ''' </summary>
     Sub Окно10КнопкаМеню0_Click(sender As Object, e As System.EventArgs) Handles Окно10КнопкаМеню0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim psob As New PropertysSobyt(Окно10КнопкаМеню0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаМеню0.MyObj, e, Nothing, "Клик")
         If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL3")
@@ -24,7 +24,7 @@ Partial Module CodeAlg
             If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
                 ' This path leaves the caption and heading unchanged and returns before
-                ' psob.Zavershit.
+                ' sobyt.Zavershit.
                 Exit Sub
             Else
                 RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text = "Таблица данных Access - db_keyroll.accdb"
@@ -41,12 +41,12 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаМеню").Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаМеню").Props.Image
 
-        psob.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
     Sub Окно10КнопкаСтол0_Click(sender As Object, e As System.EventArgs) Handles Окно10КнопкаСтол0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
-        Dim psob As New PropertysSobyt(Окно10КнопкаСтол0.MyObj, e, Nothing, "Клик")
+        Dim sobyt As New PropertysSobyt(Окно10КнопкаСтол0.MyObj, e, Nothing, "Клик")
         If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL4")
@@ -67,7 +67,7 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаСтол").Props.Text
         RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаСтол").Props.Image
 
-        psob.Zavershit()
+        sobyt.Zavershit()
     End Sub
 
 

@@ -4,7 +4,7 @@ Partial Module CodeAlg
   Sub Окно10КнопкаЗапуск0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10КнопкаЗапуск0.Click
     ' Clicks are ignored while the project is initializing.
     If peremens.RunProj.isINITIALIZATED Then Exit Sub
-    Dim osobi As New PropertysSobyt(Окно10КнопкаЗапуск0.MyObj, e, Nothing, "Клик")
+    Dim sobyt As New PropertysSobyt(Окно10КнопкаЗапуск0.MyObj, e, Nothing, "Клик")
     ' When the database box is checked, the table comes from Access; otherwise it comes from the
     ' text document.
     If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked)) Then
@@ -32,12 +32,12 @@ Partial Module CodeAlg
     peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = peremens.RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text
     peremens.RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = peremens.RunProj.GetObjFromUniqName("Окно1.КнопкаЗапуск").Props.Text
     peremens.RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = peremens.RunProj.GetObjFromUniqName("Окно1.КнопкаЗапуск").Props.Image
-    osobi.Zavershit()
+    sobyt.Zavershit()
   End Sub
 
   Sub Окно10КнопкаКонфигурация0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10КнопкаКонфигурация0.Click
     If peremens.RunProj.isINITIALIZATED Then Exit Sub
-    Dim osobi As New PropertysSobyt(Окно10КнопкаКонфигурация0.MyObj, e, Nothing, "Клик")
+    Dim sobyt As New PropertysSobyt(Окно10КнопкаКонфигурация0.MyObj, e, Nothing, "Клик")
     If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked)) Then
       Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
       peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL")
@@ -55,7 +55,7 @@ Partial Module CodeAlg
     peremens.RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = peremens.RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text
     peremens.RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = peremens.RunProj.GetObjFromUniqName("Окно1.КнопкаКонфигурация").Props.Text
     peremens.RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = peremens.RunProj.GetObjFromUniqName("Окно1.КнопкаКонфигурация").Props.Image
-    osobi.Zavershit()
+    sobyt.Zavershit()
   End Sub
 
 End Module
