@@ -4,16 +4,16 @@ Partial Module CodeAlg
         ' Clicks are ignored while RunProj.isINITIALIZATED is set.
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim sobyt As New PropertysSobyt(Окно10КнопкаКомпьютер0.MyObj, e, Nothing, "Клик")
-        If returnBoolean((RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза")).Props.Checked) Then
+        If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL5")
             ' A first cell of "1 " (compared case-insensitively) makes the grid fall back to the
             ' RTF file named in the current caption. The early exit leaves the caption, header
             ' label and stored value as they were.
-            If returnBoolean(UCase((RunProj.GetObjFromUniqName("Окно1.Таблица1")).Props.Itemvalue(0, 0)) = UCase("1 ")) Then
+            If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
                 ' The caption still holds the previous load's text here, so the file name is taken
                 ' from it by splitting on "- ".
-                RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & (RunProj.GetObjFromUniqName("_Полезные объекты._Текст")).Props.Split((RunProj.GetObjFromUniqName("Окно1.Окно1")).Props.Text, "- ", 2))
+                RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
                 Exit Sub
             Else
                 RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text = "Таблица данных Access - db_keyroll.accdb"
@@ -26,9 +26,9 @@ Partial Module CodeAlg
         End If
         ' Must run before the next line, so the stored value keeps the label text from the
         ' previous table.
-        RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = (RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы")).Props.Text
-        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = (RunProj.GetObjFromUniqName("Окно1.КнопкаКомпьютер")).Props.Text
-        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = (RunProj.GetObjFromUniqName("Окно1.КнопкаКомпьютер")).Props.Image
+        RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text
+        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаКомпьютер").Props.Text
+        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаКомпьютер").Props.Image
         sobyt.Zavershit()
     End Sub
 
@@ -36,12 +36,12 @@ Partial Module CodeAlg
     Public Sub Окно10КнопкаEnternet0_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Окно10КнопкаEnternet0.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim sobyt As New PropertysSobyt(Окно10КнопкаEnternet0.MyObj, e, Nothing, "Клик")
-        If returnBoolean((RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза")).Props.Checked) Then
+        If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL6")
             ' Same fallback as the other button, for KEYROLL6.
-            If returnBoolean(UCase((RunProj.GetObjFromUniqName("Окно1.Таблица1")).Props.Itemvalue(0, 0)) = UCase("1 ")) Then
-                RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & (RunProj.GetObjFromUniqName("_Полезные объекты._Текст")).Props.Split((RunProj.GetObjFromUniqName("Окно1.Окно1")).Props.Text, "- ", 2))
+            If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
+                RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
                 Exit Sub
             Else
                 RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text = "Таблица данных Access - db_keyroll.accdb"
@@ -53,9 +53,9 @@ Partial Module CodeAlg
             RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text = "Таблица - internet_explorer.rtf"
         End If
         ' Same order as the other button: the old label text is saved before it is overwritten.
-        RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = (RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы")).Props.Text
-        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = (RunProj.GetObjFromUniqName("Окно1.КнопкаEnternet")).Props.Text
-        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = (RunProj.GetObjFromUniqName("Окно1.КнопкаEnternet")).Props.Image
+        RunProj.GetObjFromUniqName("Окно1.ПамятьЗначение").Props.Value = RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text
+        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Text = RunProj.GetObjFromUniqName("Окно1.КнопкаEnternet").Props.Text
+        RunProj.GetObjFromUniqName("Окно1.НадписьТаблицы").Props.Image = RunProj.GetObjFromUniqName("Окно1.КнопкаEnternet").Props.Image
         sobyt.Zavershit()
     End Sub
 End Module

@@ -12,11 +12,10 @@ Partial Module CodeAlg
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL7")
 
-            Dim po = UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0))
             ' A first cell equal to "1 " (compared case-insensitively, trailing space included)
             ' loads an RTF whose name is built by splitting the current window title on "- "; the
             ' caption and remembered value then stay unchanged.
-            If returnBoolean(po = UCase("1 ")) Then
+            If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
                 Exit Sub
             Else
@@ -46,8 +45,7 @@ Partial Module CodeAlg
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL8")
 
-            Dim po = UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0))
-            If returnBoolean(po = UCase("1 ")) Then
+            If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
                 Exit Sub
             Else

@@ -12,12 +12,10 @@ Partial Module CodeAlg
             ' Runs after the Окно10КнопкаТаблПров0 handler, which is called with Nothing as its
             ' event args.
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL9")
-            Dim ЗнВРегистр
-            ЗнВРегистр = UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0))
 
             ' A first cell of "1 " means the table has no data. The RTF name is then cut from the
             ' current caption, so it depends on what an earlier load left there.
-            If returnBoolean(ЗнВРегистр = UCase("1 ")) Then
+            If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
                 ' Returns before the heading update, so the heading keeps its previous text and
                 ' image.
@@ -46,9 +44,7 @@ Partial Module CodeAlg
         If returnBoolean(RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
             Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL10")
-            Dim ЗнВРегистр
-            ЗнВРегистр = UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0))
-            If returnBoolean(ЗнВРегистр = UCase("1 ")) Then
+            If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
                 RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
                 Exit Sub
             Else

@@ -7,12 +7,12 @@ Partial Module CodeAlg
     Dim sobyt As New PropertysSobyt(Окно10КнопкаЗапуск0.MyObj, e, Nothing, "Клик")
     ' When the database box is checked, the table comes from Access; otherwise it comes from the
     ' text document.
-    If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked)) Then
+    If peremens.returnBoolean(peremens.RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
       Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
       peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL11")
       ' A first cell of "1 " (compared case-insensitively) marks a flagged record, so the text
       ' document named in the window title is opened in place of the Access table.
-      If peremens.returnBoolean(CStr(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 "))) Then
+      If peremens.returnBoolean(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
         ' The file name comes from the current window title split on "- ", so it depends on the
         ' title set by an earlier load, such as "Таблица - zapusk_programm.rtf".
         peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(peremens.RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
@@ -38,10 +38,10 @@ Partial Module CodeAlg
   Sub Окно10КнопкаКонфигурация0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Окно10КнопкаКонфигурация0.Click
     If peremens.RunProj.isINITIALIZATED Then Exit Sub
     Dim sobyt As New PropertysSobyt(Окно10КнопкаКонфигурация0.MyObj, e, Nothing, "Клик")
-    If peremens.returnBoolean(CStr(peremens.RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked)) Then
+    If peremens.returnBoolean(peremens.RunProj.GetObjFromUniqName("Окно1.ГалочкаБаза").Props.Checked) Then
       Окно10КнопкаТаблПров0_Click(Окно10КнопкаТаблПров0, Nothing)
       peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.OpenAccess("Data\access\db_keyroll.accdb", "KEYROLL")
-      If peremens.returnBoolean(CStr(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 "))) Then
+      If peremens.returnBoolean(UCase(peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(0, 0)) = UCase("1 ")) Then
         peremens.RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Opentable("Data\rtf\" & peremens.RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Split(peremens.RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text, "- ", 2))
         Exit Sub
       Else

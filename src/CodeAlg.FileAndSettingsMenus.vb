@@ -17,7 +17,7 @@ Partial Module CodeAlg
         RunProj.GetObjFromUniqName("Окно1.Окно сохраненияСписка").Props.Showdialog()
         ' Saves only when Wascancel is "Нет", ignoring case. Any other value, including empty,
         ' skips the save and leaves the title unchanged.
-        If returnBoolean(CStr(UCase(RunProj.GetObjFromUniqName("Окно1.Окно сохраненияСписка").Props.Wascancel) = UCase("Нет"))) Then
+        If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Окно сохраненияСписка").Props.Wascancel) = UCase("Нет")) Then
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Savetable(RunProj.GetObjFromUniqName("Окно1.Окно сохраненияСписка").Props.Filename)
             RunProj.GetObjFromUniqName("Окно1.Окно1").Props.Text = "Таблица - " & RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Getfilename(RunProj.GetObjFromUniqName("Окно1.Окно сохраненияСписка").Props.Filename)
             Окно10НадписьТаблицы0_Textchanged(Окно10НадписьТаблицы0, Nothing)
@@ -39,7 +39,7 @@ Partial Module CodeAlg
         '--------------------------------------------
         RunProj.GetObjFromUniqName("_Полезные объекты._Показать сообщение").Props.Showmessage("Перезагрузить компьютер?", "ок отмена", "вопросительное", "Keyroll")
         ' Restarts only after the user confirms with OK.
-        If returnBoolean(CStr(RunProj.GetObjFromUniqName("_Полезные объекты._Показать сообщение").Props.Wasok)) Then
+        If returnBoolean(RunProj.GetObjFromUniqName("_Полезные объекты._Показать сообщение").Props.Wasok) Then
             RunProj.GetObjFromUniqName("_Полезные объекты._Система").Props.Restart()
         End If
         Call sobyt.Zavershit()
@@ -49,7 +49,7 @@ Partial Module CodeAlg
         If RunProj.isINITIALIZATED Then Return
         Dim sobyt As New PropertysSobyt(Окно10Меню1_Настройки_Вид0.MyObj, e, Nothing, "Клик")
         '--------------------------------------------
-        If returnBoolean(CStr(RunProj.GetObjFromUniqName("Окно1.Меню1 Настройки Вид").Props.Checked)) Then
+        If returnBoolean(RunProj.GetObjFromUniqName("Окно1.Меню1 Настройки Вид").Props.Checked) Then
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Selectionmode = "ячейки и строки"
         Else
             RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Selectionmode = "строки"
@@ -61,7 +61,7 @@ Partial Module CodeAlg
         If RunProj.isINITIALIZATED Then Return
         Dim sobyt As New PropertysSobyt(Окно10Меню1_Настройки_Поверх0.MyObj, e, Nothing, "Клик")
         '--------------------------------------------
-        If returnBoolean(CStr(UCase(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.TopMost) = UCase("Нет"))) Then
+        If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Окно1").Props.TopMost) = UCase("Нет")) Then
             ' The menu check mark is set together with TopMost in both branches, so the two stay
             ' in step.
             RunProj.GetObjFromUniqName("Окно1.Меню1 Настройки Поверх").Props.Checked = "Да"

@@ -61,11 +61,9 @@ Partial Module CodeAlg
         ' administrator mode. cp866 decodes the console output of WHOAMI /PRIV.
         RunProj.GetObjFromUniqName("Окно1.ТекстЗапросов").Props.Text = RunProj.GetObjFromUniqName("_Полезные объекты._Система").Props.Runwithresult("WHOAMI", "/PRIV", "cp866")
 
-        Dim lll As String = UCase(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Indexofwithoutquotes(RunProj.GetObjFromUniqName("Окно1.ТекстЗапросов").Props.Text, "SeRemoteShutdownPrivilege", 1))
-
         ' The search result is a 1-based position as text, and "0" means the privilege name was
         ' not found.
-        If lll = UCase("0") Then
+        If UCase(RunProj.GetObjFromUniqName("_Полезные объекты._Текст").Props.Indexofwithoutquotes(RunProj.GetObjFromUniqName("Окно1.ТекстЗапросов").Props.Text, "SeRemoteShutdownPrivilege", 1)) = UCase("0") Then
             RunProj.GetObjFromUniqName("Окно1.НадписьАдмин").Props.Text = "Пользователь"
             RunProj.GetObjFromUniqName("Окно1.НадписьIco").Props.Image = "Data\ico\user-min.png"
         Else

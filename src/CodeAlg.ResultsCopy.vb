@@ -15,10 +15,10 @@ Partial Module CodeAlg
         Dim sobyt As New PropertysSobyt(Окно30Меню1_Копировать0.MyObj, e, Nothing, "Клик")
         '---------------
 
-        CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Rowsadd(ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Getlastrow("вся таблица")) + ToDouble("1"), CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Itemvalue(CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Selectedrows, 1), CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Itemvalue(CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Selectedrows, 2), CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Itemvalue(CType(RunProj.GetObjFromUniqName("Окно3.Таблица2"), Object).Props.Selectedrows, 3), "", "")
+        RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Rowsadd(ToDouble(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Getlastrow("вся таблица")) + ToDouble("1"), RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Selectedrows, 1), RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Selectedrows, 2), RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Itemvalue(RunProj.GetObjFromUniqName("Окно3.Таблица2").Props.Selectedrows, 3), "", "")
 
-        If returnBoolean(UCase(CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Itemvalue(ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Getlastrow("вся таблица")) - ToDouble("1"), 3)) = UCase("@")) Then
-            CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Itemvalue(ToDouble(CType(RunProj.GetObjFromUniqName("Окно1.Таблица1"), Object).Props.Getlastrow("вся таблица")) - ToDouble("1"), 3) = ""
+        If returnBoolean(UCase(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(ToDouble(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Getlastrow("вся таблица")) - ToDouble("1"), 3)) = UCase("@")) Then
+            RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Itemvalue(ToDouble(RunProj.GetObjFromUniqName("Окно1.Таблица1").Props.Getlastrow("вся таблица")) - ToDouble("1"), 3) = ""
         End If
 
         '---------------
