@@ -2,7 +2,7 @@ Option Strict Off
 Imports System.Math
 
 Partial Module CodeAlg
-#Region "PeremenExample"
+#Region "Окно10Всплывающее_меню_Список_КопВсе0"
 #End Region
     Public Sub Окно10Всплывающее_меню_Список_КопВсе0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Окно10Всплывающее_меню_Список_КопВсе0.Click
         If RunProj.isINITIALIZATED Then Exit Sub

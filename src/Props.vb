@@ -7,25 +7,25 @@ Imports System.Text
 ''' not found); rows and columns of a table are 0-based. Assigning New Object() {x} stores x.
 ''' </summary>
 Public Class Props
-    Private ReadOnly o As Object
+    Private ReadOnly owner As Object
 
     Public Sub New(ByVal owner As Object)
-        o = owner
+        Me.owner = owner
     End Sub
 
 #Region "Values"
     ''' <summary>A value assigned as New Object() {x} is x.</summary>
-    Private Shared Function Un(ByVal value As Object) As Object
+    Private Shared Function Unwrapped(ByVal value As Object) As Object
         If TypeOf value Is Object() Then Return CType(value, Object())(0)
         Return value
     End Function
 
-    Private Shared Function S(ByVal value As Object) As String
-        Return CStr(If(Un(value), ""))
+    Private Shared Function AsText(ByVal value As Object) As String
+        Return CStr(If(Unwrapped(value), ""))
     End Function
 
-    Private Shared Function N(ByVal value As Object) As Integer
-        Return CInt(Int(ToDouble(Un(value))))
+    Private Shared Function AsNumber(ByVal value As Object) As Integer
+        Return CInt(Int(ToDouble(Unwrapped(value))))
     End Function
 
     ''' <summary>
@@ -34,48 +34,48 @@ Public Class Props
     ''' </summary>
     Public Shared Function RandomNumber(ByVal upTo As Object) As String
         Static generator As New Random()
-        Return CStr(generator.Next(N(upTo)))
+        Return CStr(generator.Next(AsNumber(upTo)))
     End Function
 
     Public Property Text As Object
         Get
-            Return o.Text
+            Return owner.Text
         End Get
         Set(ByVal value As Object)
-            o.Text = S(value)
+            owner.Text = AsText(value)
         End Set
     End Property
 
     Public Property Value As Object
         Get
-            Return o.Value
+            Return owner.Value
         End Get
         Set(ByVal value As Object)
-            o.Value = S(value)
+            owner.Value = AsText(value)
         End Set
     End Property
 
     Public WriteOnly Property Visible As Object
         Set(ByVal value As Object)
-            o.Visible = returnBoolean(Un(value))
+            owner.Visible = returnBoolean(Unwrapped(value))
         End Set
     End Property
 
     Public Property Enabled As Object
         Get
-            Return Da(o.Enabled)
+            Return Da(owner.Enabled)
         End Get
         Set(ByVal value As Object)
-            o.Enabled = returnBoolean(Un(value))
+            owner.Enabled = returnBoolean(Unwrapped(value))
         End Set
     End Property
 
     Public Property Checked As Object
         Get
-            Return Da(o.Checked)
+            Return Da(owner.Checked)
         End Get
         Set(ByVal value As Object)
-            o.Checked = returnBoolean(Un(value))
+            owner.Checked = returnBoolean(Unwrapped(value))
         End Set
     End Property
 
@@ -86,42 +86,42 @@ Public Class Props
             Return imagePath
         End Get
         Set(ByVal value As Object)
-            imagePath = Trim(S(value))
+            imagePath = Trim(AsText(value))
             If File.Exists(FilePath(imagePath)) Then
-                o.Image = Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(FilePath(imagePath))))
+                owner.Image = Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(FilePath(imagePath))))
             Else
-                o.Image = Nothing
+                owner.Image = Nothing
             End If
         End Set
     End Property
 
     Public WriteOnly Property Imagealign As Object
         Set(ByVal value As Object)
-            Select Case S(value)
-                Case "низ" : o.ImageAlign = ContentAlignment.BottomCenter
-                Case "слева" : o.ImageAlign = ContentAlignment.MiddleLeft
-                Case Else : o.ImageAlign = ContentAlignment.MiddleCenter
+            Select Case AsText(value)
+                Case "низ" : owner.ImageAlign = ContentAlignment.BottomCenter
+                Case "слева" : owner.ImageAlign = ContentAlignment.MiddleLeft
+                Case Else : owner.ImageAlign = ContentAlignment.MiddleCenter
             End Select
         End Set
     End Property
 
     Public Sub Bringtofront()
-        o.BringToFront()
+        owner.BringToFront()
     End Sub
 
     ''' <summary>Opens a link through explorer; a link label opens its own text.</summary>
     Public InternetLink As String = "Да"
     Public Sub GoInternetLink(ByVal link As Object)
-        Run("explorer", If(link, o.Text))
+        Run("explorer", If(link, owner.Text))
     End Sub
 
     ''' <summary>Counts a timer's ticks.</summary>
     Public IntervalCount As Integer
     Public Sub Start()
-        o.Start()
+        owner.Start()
     End Sub
     Public Sub [Stop]()
-        o.Stop()
+        owner.Stop()
     End Sub
 #End Region
 
@@ -132,98 +132,98 @@ Public Class Props
 
     Public ReadOnly Property Width As Object
         Get
-            Return CStr(o.Width)
+            Return CStr(owner.Width)
         End Get
     End Property
 
     Public WriteOnly Property X As Object
         Set(ByVal value As Object)
-            o.Left = N(value)
+            owner.Left = AsNumber(value)
         End Set
     End Property
 
     Public Property TopMost As Object
         Get
-            Return Da(o.TopMost)
+            Return Da(owner.TopMost)
         End Get
         Set(ByVal value As Object)
-            o.TopMost = returnBoolean(Un(value))
+            owner.TopMost = returnBoolean(Unwrapped(value))
         End Set
     End Property
 
     ''' <summary>Percent: 100 is opaque.</summary>
     Public WriteOnly Property Opacity As Object
         Set(ByVal value As Object)
-            o.Opacity = ToDouble(Un(value)) / 100
+            owner.Opacity = ToDouble(Unwrapped(value)) / 100
         End Set
     End Property
 
     Public WriteOnly Property Formborderstyle As Object
         Set(ByVal value As Object)
-            If S(value) = "фиксированное окно инструментов" Then o.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedToolWindow Else o.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
+            If AsText(value) = "фиксированное окно инструментов" Then owner.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedToolWindow Else owner.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
         End Set
     End Property
 
     ''' <summary>"нормальный" is the only state the handlers ask for.</summary>
     Public WriteOnly Property Windowstate As Object
         Set(ByVal value As Object)
-            If S(value) = "нормальный" Then o.WindowState = FormWindowState.Normal
+            If AsText(value) = "нормальный" Then owner.WindowState = FormWindowState.Normal
         End Set
     End Property
 
     Public Sub Show()
-        o.Show()
+        owner.Show()
     End Sub
     Public Sub Hide()
-        o.Hide()
+        owner.Hide()
     End Sub
     Public Sub Close()
-        o.Close()
+        owner.Close()
     End Sub
 #End Region
 
 #Region "Text objects and _Текст"
     Private Shared Function Lines(ByVal text As Object) As String()
-        Return S(text).Replace(vbCrLf, vbLf).Split(vbLf(0))
+        Return AsText(text).Replace(vbCrLf, vbLf).Split(vbLf(0))
     End Function
 
     ''' <summary>Line n (1-based) of the object's text, or of the text given.</summary>
     Public Function Line(ByVal ParamArray args As Object()) As String
-        Dim all As String() = Lines(If(args.Length = 1, o.Text, args(0)))
-        Dim index As Integer = N(args(args.Length - 1))
+        Dim all As String() = Lines(If(args.Length = 1, owner.Text, args(0)))
+        Dim index As Integer = AsNumber(args(args.Length - 1))
         If index < 1 OrElse index > all.Length Then Return ""
         Return all(index - 1)
     End Function
 
     Public ReadOnly Property Linescount As Object
         Get
-            Return CStr(Lines(o.Text).Length)
+            Return CStr(Lines(owner.Text).Length)
         End Get
     End Property
 
     ''' <summary>Part n (1-based) of the text cut at the delimiter; "" past the last.</summary>
     Public Function Split(ByVal text As Object, ByVal delimiter As Object, ByVal n As Object) As String
-        Dim parts As String() = S(text).Split(New String() {S(delimiter)}, StringSplitOptions.None)
-        Dim index As Integer = Props.N(n)
+        Dim parts As String() = AsText(text).Split(New String() {AsText(delimiter)}, StringSplitOptions.None)
+        Dim index As Integer = AsNumber(n)
         If index < 1 OrElse index > parts.Length Then Return ""
         Return parts(index - 1)
     End Function
 
     Public Function Splitcount(ByVal text As Object, ByVal delimiter As Object) As String
-        Return CStr(S(text).Split(New String() {S(delimiter)}, StringSplitOptions.None).Length)
+        Return CStr(AsText(text).Split(New String() {AsText(delimiter)}, StringSplitOptions.None).Length)
     End Function
 
     Public Function Indexof(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
-        Return CStr(InStr(Math.Max(1, N(start)), S(text), S(part), CompareMethod.Binary))
+        Return CStr(InStr(Math.Max(1, AsNumber(start)), AsText(text), AsText(part), CompareMethod.Binary))
     End Function
 
     Public Function Indexofignorecase(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
-        Return CStr(InStr(Math.Max(1, N(start)), S(text), S(part), CompareMethod.Text))
+        Return CStr(InStr(Math.Max(1, AsNumber(start)), AsText(text), AsText(part), CompareMethod.Text))
     End Function
 
     ''' <summary>The position of part outside the quoted stretches of the text.</summary>
     Public Function Indexofwithoutquotes(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
-        Dim chars As Char() = S(text).ToCharArray()
+        Dim chars As Char() = AsText(text).ToCharArray()
         Dim quoted As Boolean = False
         For i As Integer = 0 To chars.Length - 1
             If chars(i) = """"c Then quoted = Not quoted
@@ -235,70 +235,70 @@ Public Class Props
     ''' <summary>The number of the first line from start on that holds part, "0" if none.</summary>
     Public Function Indexofline(ByVal text As Object, ByVal part As Object, ByVal start As Object) As String
         Dim all As String() = Lines(text)
-        For i As Integer = Math.Max(1, N(start)) To all.Length
-            If InStr(all(i - 1), S(part), CompareMethod.Text) > 0 Then Return CStr(i)
+        For i As Integer = Math.Max(1, AsNumber(start)) To all.Length
+            If InStr(all(i - 1), AsText(part), CompareMethod.Text) > 0 Then Return CStr(i)
         Next
         Return "0"
     End Function
 
     Public Function Substring(ByVal text As Object, ByVal start As Object, ByVal length As Object) As String
-        If N(length) < 1 OrElse N(start) < 1 Then Return ""
-        Return Mid(S(text), N(start), N(length))
+        If AsNumber(length) < 1 OrElse AsNumber(start) < 1 Then Return ""
+        Return Mid(AsText(text), AsNumber(start), AsNumber(length))
     End Function
 
     Public Function Remove(ByVal text As Object, ByVal start As Object, ByVal length As Object) As String
-        Dim t As String = S(text)
-        If N(start) < 1 OrElse N(start) > t.Length Then Return t
-        Return Left(t, N(start) - 1) & Mid(t, N(start) + Math.Max(0, N(length)))
+        Dim t As String = AsText(text)
+        If AsNumber(start) < 1 OrElse AsNumber(start) > t.Length Then Return t
+        Return Left(t, AsNumber(start) - 1) & Mid(t, AsNumber(start) + Math.Max(0, AsNumber(length)))
     End Function
 
     ''' <summary>Puts part into the text so that it starts at the position.</summary>
     Public Function Insert(ByVal text As Object, ByVal position As Object, ByVal part As Object) As String
-        Dim t As String = S(text)
-        Dim at As Integer = Math.Min(Math.Max(1, N(position)), t.Length + 1)
-        Return Left(t, at - 1) & S(part) & Mid(t, at)
+        Dim t As String = AsText(text)
+        Dim at As Integer = Math.Min(Math.Max(1, AsNumber(position)), t.Length + 1)
+        Return Left(t, at - 1) & AsText(part) & Mid(t, at)
     End Function
 
     Public Function Trimall(ByVal text As Object) As String
-        Return S(text).Trim()
+        Return AsText(text).Trim()
     End Function
 
     Public Function Trimstart(ByVal text As Object) As String
-        Return S(text).TrimStart()
+        Return AsText(text).TrimStart()
     End Function
 
     ''' <summary>Drops the last character.</summary>
     Public Function Trimend(ByVal text As Object) As String
-        Dim t As String = S(text)
+        Dim t As String = AsText(text)
         Return If(t.Length = 0, t, t.Substring(0, t.Length - 1))
     End Function
 
     ''' <summary>"Нет" when the text holds part.</summary>
     Public Function Consistno(ByVal text As Object, ByVal part As Object) As String
-        Return Da(Not S(text).Contains(S(part)))
+        Return Da(Not AsText(text).Contains(AsText(part)))
     End Function
 
     Public Function Putinquotes(ByVal text As Object) As String
-        Return """" & S(text) & """"
+        Return """" & AsText(text) & """"
     End Function
 
     Public Function Deletequotes(ByVal text As Object) As String
-        Return S(text).Replace("""", "")
+        Return AsText(text).Replace("""", "")
     End Function
 
     Public Function Replaceall(ByVal text As Object, ByVal part As Object, ByVal replacement As Object) As String
-        If S(part) = "" Then Return S(text)
-        Return S(text).Replace(S(part), S(replacement))
+        If AsText(part) = "" Then Return AsText(text)
+        Return AsText(text).Replace(AsText(part), AsText(replacement))
     End Function
 
     Public Function Replaceone(ByVal text As Object, ByVal part As Object, ByVal replacement As Object) As String
-        Dim at As Integer = InStr(S(text), S(part), CompareMethod.Binary)
-        If at = 0 OrElse S(part) = "" Then Return S(text)
-        Return Left(S(text), at - 1) & S(replacement) & Mid(S(text), at + S(part).Length)
+        Dim at As Integer = InStr(AsText(text), AsText(part), CompareMethod.Binary)
+        If at = 0 OrElse AsText(part) = "" Then Return AsText(text)
+        Return Left(AsText(text), at - 1) & AsText(replacement) & Mid(AsText(text), at + AsText(part).Length)
     End Function
 
     Public Function Charslength(ByVal text As Object) As String
-        Return CStr(S(text).Length)
+        Return CStr(AsText(text).Length)
     End Function
 #End Region
 
@@ -308,14 +308,14 @@ Public Class Props
     ''' "\" is taken from the program's folder.
     ''' </summary>
     Private Shared Function FilePath(ByVal path As Object) As String
-        Dim p As String = Trim(S(path))
+        Dim p As String = Trim(AsText(path))
         If p.StartsWith("\") Then p = Papks("папка проекта") & p.Substring(1)
         Return p.Replace("\"c, IO.Path.DirectorySeparatorChar)
     End Function
 
     ''' <summary>"cp866", "юникод" (UTF-16 with its mark) or "по умолчанию".</summary>
     Private Shared Function Enc(ByVal name As Object) As Encoding
-        Select Case LCase(S(name))
+        Select Case LCase(AsText(name))
             Case "cp866" : Return Encoding.GetEncoding(866)
             Case "юникод" : Return Encoding.Unicode
             Case Else : Return Encoding.Default
@@ -323,7 +323,7 @@ Public Class Props
     End Function
 
     Public Function Existfile(ByVal path As Object) As String
-        Return Da(S(path) <> "" AndAlso File.Exists(FilePath(path)))
+        Return Da(AsText(path) <> "" AndAlso File.Exists(FilePath(path)))
     End Function
 
     Public Sub Delete(ByVal path As Object)
@@ -349,9 +349,9 @@ Public Class Props
 
     ''' <summary>Each file of that name under the folder, each followed by "; ".</summary>
     Public Function Findfile(ByVal folder As Object, ByVal name As Object) As String
-        If S(name) = "" OrElse Not Directory.Exists(FilePath(folder)) Then Return ""
+        If AsText(name) = "" OrElse Not Directory.Exists(FilePath(folder)) Then Return ""
         Dim found As New StringBuilder()
-        For Each path As String In Directory.GetFiles(FilePath(folder), S(name), SearchOption.AllDirectories)
+        For Each path As String In Directory.GetFiles(FilePath(folder), AsText(name), SearchOption.AllDirectories)
             found.Append(path & "; ")
         Next
         Return found.ToString()
@@ -363,11 +363,11 @@ Public Class Props
     End Function
 
     Public Sub Saveinfile(ByVal path As Object, ByVal text As Object, ByVal encoding As Object)
-        File.WriteAllText(FilePath(path), S(text), Enc(encoding))
+        File.WriteAllText(FilePath(path), AsText(text), Enc(encoding))
     End Sub
 
     Public Sub Appendtext(ByVal path As Object, ByVal text As Object, ByVal encoding As Object)
-        File.AppendAllText(FilePath(path), S(text), Enc(encoding))
+        File.AppendAllText(FilePath(path), AsText(text), Enc(encoding))
     End Sub
 #End Region
 
@@ -399,9 +399,9 @@ Public Class Props
     ''' is quoted again for those.
     ''' </summary>
     Private Shared Function CommandLine(ByVal arguments As Object) As String
-        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return S(arguments)
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return AsText(arguments)
         Dim parts As New List(Of String), part As New StringBuilder(), quoted As Boolean = False, started As Boolean = False
-        Dim line As String = S(arguments)
+        Dim line As String = AsText(arguments)
         For i As Integer = 0 To line.Length - 1
             If line(i) = "\"c AndAlso i + 1 < line.Length AndAlso line(i + 1) = """"c Then
                 part.Append(""""c)
@@ -425,7 +425,7 @@ Public Class Props
 
     ''' <summary>Starts a program and returns at once.</summary>
     Public Sub Run(ByVal program As Object, ByVal arguments As Object)
-        Process.Start(New ProcessStartInfo(S(program), CommandLine(arguments)) With {.UseShellExecute = False})
+        Process.Start(New ProcessStartInfo(AsText(program), CommandLine(arguments)) With {.UseShellExecute = False})
     End Sub
 
     Public Sub Restart()
@@ -434,7 +434,7 @@ Public Class Props
 
     Public WriteOnly Property Clipboardtext As Object
         Set(ByVal value As Object)
-            If S(value) = "" Then Clipboard.Clear() Else Clipboard.SetText(S(value))
+            If AsText(value) = "" Then Clipboard.Clear() Else Clipboard.SetText(AsText(value))
         End Set
     End Property
 
@@ -456,14 +456,14 @@ Public Class Props
 
 #Region "_Реестр"
     Public Function Existsubkey(ByVal key As Object) As String
-        Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(S(key), False)
+        Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(AsText(key), False)
             Return Da(found IsNot Nothing)
         End Using
     End Function
 
     ''' <summary>The value at "key\\name" ("\\" parts the key from the value name); Nothing if there is none.</summary>
     Private Shared Function RegistryValue(ByVal path As Object) As Object
-        Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
+        Dim parts As String() = AsText(path).Split(New String() {"\\"}, StringSplitOptions.None)
         Using found As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), False)
             Return If(found Is Nothing, Nothing, found.GetValue(parts(1)))
         End Using
@@ -479,12 +479,12 @@ Public Class Props
 
     ''' <summary>Writes the value; the kind "число" is a DWORD, any other a string.</summary>
     Public Sub Createkey(ByVal path As Object, ByVal value As Object, ByVal kind As Object)
-        Dim parts As String() = S(path).Split(New String() {"\\"}, StringSplitOptions.None)
+        Dim parts As String() = AsText(path).Split(New String() {"\\"}, StringSplitOptions.None)
         Using written As Microsoft.Win32.RegistryKey = RegistryKeyOf(parts(0), True)
-            If S(kind) = "число" Then
-                written.SetValue(parts(1), N(value), Microsoft.Win32.RegistryValueKind.DWord)
+            If AsText(kind) = "число" Then
+                written.SetValue(parts(1), AsNumber(value), Microsoft.Win32.RegistryValueKind.DWord)
             Else
-                written.SetValue(parts(1), S(value))
+                written.SetValue(parts(1), AsText(value))
             End If
         End Using
     End Sub
@@ -506,19 +506,19 @@ Public Class Props
     ''' <summary>Buttons "ок", "ок отмена", "да нет", "да нет отмена"; icons by their Russian names.</summary>
     Public Sub Showmessage(ByVal text As Object, ByVal buttons As Object, ByVal icon As Object, ByVal title As Object)
         Dim kind As MessageBoxButtons = MessageBoxButtons.OK
-        Select Case LCase(S(buttons))
+        Select Case LCase(AsText(buttons))
             Case "ок отмена" : kind = MessageBoxButtons.OKCancel
             Case "да нет" : kind = MessageBoxButtons.YesNo
             Case "да нет отмена" : kind = MessageBoxButtons.YesNoCancel
         End Select
         Dim picture As MessageBoxIcon = MessageBoxIcon.None
-        Select Case LCase(S(icon))
+        Select Case LCase(AsText(icon))
             Case "ошибка" : picture = MessageBoxIcon.Error
             Case "вопросительное" : picture = MessageBoxIcon.Question
             Case "внимание" : picture = MessageBoxIcon.Warning
             Case "информационное" : picture = MessageBoxIcon.Information
         End Select
-        answer = MessageBox.Show(S(text), S(title), kind, picture)
+        answer = MessageBox.Show(AsText(text), AsText(title), kind, picture)
     End Sub
 
     Public ReadOnly Property Wasok As Object
@@ -536,40 +536,40 @@ Public Class Props
     ''' <summary>The last message's or dialog's answer was Cancel (a dialog: anything but OK).</summary>
     Public ReadOnly Property Wascancel As Object
         Get
-            If TypeOf o Is PoleznieObj Then Return Da(answer = DialogResult.Cancel)
+            If TypeOf owner Is PoleznieObj Then Return Da(answer = DialogResult.Cancel)
             Return Da(answer <> DialogResult.OK)
         End Get
     End Property
 
     Public WriteOnly Property Initialdirectory As Object
         Set(ByVal value As Object)
-            o.Dialog.InitialDirectory = FilePath(value)
+            owner.Dialog.InitialDirectory = FilePath(value)
         End Set
     End Property
 
     Public WriteOnly Property Filter As Object
         Set(ByVal value As Object)
-            o.Dialog.Filter = S(value)
+            owner.Dialog.Filter = AsText(value)
         End Set
     End Property
 
     Public WriteOnly Property Title As Object
         Set(ByVal value As Object)
-            o.Dialog.Title = S(value)
+            owner.Dialog.Title = AsText(value)
         End Set
     End Property
 
     Public Property Filename As Object
         Get
-            Return o.Dialog.FileName
+            Return owner.Dialog.FileName
         End Get
         Set(ByVal value As Object)
-            o.Dialog.FileName = S(value)
+            owner.Dialog.FileName = AsText(value)
         End Set
     End Property
 
     Public Sub Showdialog()
-        answer = o.Dialog.ShowDialog()
+        answer = owner.Dialog.ShowDialog()
     End Sub
 #End Region
 
@@ -577,28 +577,28 @@ Public Class Props
     ''' <summary>The list's lines, one item each, each ending its line as the appended entries do.</summary>
     Public Property Items As Object
         Get
-            Return String.Concat(CType(o, ListBox).Items.Cast(Of Object).Select(Function(item) CStr(item) & vbCrLf))
+            Return String.Concat(CType(owner, ListBox).Items.Cast(Of Object).Select(Function(item) CStr(item) & vbCrLf))
         End Get
         Set(ByVal value As Object)
-            o.Items.Clear()
+            owner.Items.Clear()
             For Each item As String In Lines(value)
-                If item <> "" Then o.Items.Add(item)
+                If item <> "" Then owner.Items.Add(item)
             Next
         End Set
     End Property
 
     Public ReadOnly Property Selecteditem As Object
         Get
-            Return CStr(If(o.SelectedItem, ""))
+            Return CStr(If(owner.SelectedItem, ""))
         End Get
     End Property
 
     Public Sub Itemsremove(ByVal item As Object)
-        o.Items.Remove(S(item))
+        owner.Items.Remove(AsText(item))
     End Sub
 
     Public Sub Clear()
-        o.Items.Clear()
+        owner.Items.Clear()
     End Sub
 #End Region
 
@@ -608,13 +608,13 @@ Public Class Props
 
     Private ReadOnly Property Grid As DataGridView
         Get
-            Return CType(o, DataGridView)
+            Return CType(owner, DataGridView)
         End Get
     End Property
 
     Private Function Cell(ByVal row As Object, ByVal column As Object) As DataGridViewCell
-        If N(row) < 0 OrElse N(row) >= Grid.Rows.Count OrElse N(column) < 0 OrElse N(column) >= Grid.Columns.Count Then Return Nothing
-        Return Grid.Rows(N(row)).Cells(N(column))
+        If AsNumber(row) < 0 OrElse AsNumber(row) >= Grid.Rows.Count OrElse AsNumber(column) < 0 OrElse AsNumber(column) >= Grid.Columns.Count Then Return Nothing
+        Return Grid.Rows(AsNumber(row)).Cells(AsNumber(column))
     End Function
 
     Public Property Itemvalue(ByVal row As Object, ByVal column As Object) As Object
@@ -625,7 +625,7 @@ Public Class Props
         End Get
         Set(ByVal value As Object)
             Dim found As DataGridViewCell = Cell(row, column)
-            If found IsNot Nothing Then found.Value = S(value)
+            If found IsNot Nothing Then found.Value = AsText(value)
         End Set
     End Property
 
@@ -642,22 +642,22 @@ Public Class Props
     End Function
 
     Public Function Getnextrow(ByVal row As Object, ByVal scope As Object) As String
-        Return CStr(N(row) + 1)
+        Return CStr(AsNumber(row) + 1)
     End Function
 
     ''' <summary>The cells given as "c" or "0,1,2" of the row: "Да" when all are selected.</summary>
     Public Property Itemselected(ByVal row As Object, ByVal columns As Object) As Object
         Get
-            For Each column As String In S(columns).Split(","c)
+            For Each column As String In AsText(columns).Split(","c)
                 Dim found As DataGridViewCell = Cell(row, column)
                 If found Is Nothing OrElse Not found.Selected Then Return "Нет"
             Next
             Return "Да"
         End Get
         Set(ByVal value As Object)
-            For Each column As String In S(columns).Split(","c)
+            For Each column As String In AsText(columns).Split(","c)
                 Dim found As DataGridViewCell = Cell(row, column)
-                If found IsNot Nothing Then found.Selected = returnBoolean(Un(value))
+                If found IsNot Nothing Then found.Selected = returnBoolean(Unwrapped(value))
             Next
         End Set
     End Property
@@ -675,7 +675,7 @@ Public Class Props
             Return String.Join(",", SelectedInOrder().Select(Function(c) CStr(If(c.Value, ""))))
         End Get
         Set(ByVal value As Object)
-            Dim values As String() = S(value).Split(","c)
+            Dim values As String() = AsText(value).Split(","c)
             Dim cells As List(Of DataGridViewCell) = SelectedInOrder()
             Dim skipped As Integer = Math.Max(0, cells.Count - values.Length)
             For i As Integer = 0 To Math.Min(values.Length, cells.Count) - 1
@@ -693,26 +693,26 @@ Public Class Props
             Return "0"
         End Get
         Set(ByVal value As Object)
-            If N(value) >= Grid.Rows.Count Then Return
+            If AsNumber(value) >= Grid.Rows.Count Then Return
             Grid.ClearSelection()
-            Grid.Rows(N(value)).Selected = True
+            Grid.Rows(AsNumber(value)).Selected = True
         End Set
     End Property
 
     Public WriteOnly Property Selectionmode As Object
         Set(ByVal value As Object)
-            If S(value) = "строки" Then Grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect Else Grid.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
+            If AsText(value) = "строки" Then Grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect Else Grid.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
         End Set
     End Property
 
     Public WriteOnly Property Columnswidth(ByVal column As Object) As Object
         Set(ByVal value As Object)
-            Grid.Columns(N(column)).Width = N(value)
+            Grid.Columns(AsNumber(column)).Width = AsNumber(value)
         End Set
     End Property
 
     Private Shared Function Texts(ByVal values As Object()) As Object()
-        Return values.Select(Function(v) CObj(S(v))).ToArray()
+        Return values.Select(Function(v) CObj(AsText(v))).ToArray()
     End Function
 
     Public Sub Rowsadd(ByVal ParamArray values As Object())
@@ -721,7 +721,7 @@ Public Class Props
 
     ''' <summary>Inserts the row at the index and selects it alone.</summary>
     Public Sub Rowsinsert(ByVal row As Object, ByVal ParamArray values As Object())
-        Dim at As Integer = Math.Min(Math.Max(0, N(row)), CInt(Getlastrow("")))
+        Dim at As Integer = Math.Min(Math.Max(0, AsNumber(row)), CInt(Getlastrow("")))
         Grid.Rows.Insert(at, Texts(values))
         Grid.ClearSelection()
         Grid.Rows(at).Selected = True
@@ -729,11 +729,11 @@ Public Class Props
 
     ''' <summary>Removes the row; the row that takes its place becomes the current one.</summary>
     Public Sub Rowsremove(ByVal row As Object)
-        If N(row) < 0 OrElse N(row) >= CInt(Getlastrow("")) Then Return
+        If AsNumber(row) < 0 OrElse AsNumber(row) >= CInt(Getlastrow("")) Then Return
         Dim column As Integer = If(Grid.CurrentCell Is Nothing, 0, Grid.CurrentCell.ColumnIndex)
         Grid.CurrentCell = Nothing
-        Grid.Rows.RemoveAt(N(row))
-        Grid.CurrentCell = Grid.Rows(Math.Min(N(row), Grid.Rows.Count - 1)).Cells(column)
+        Grid.Rows.RemoveAt(AsNumber(row))
+        Grid.CurrentCell = Grid.Rows(Math.Min(AsNumber(row), Grid.Rows.Count - 1)).Cells(column)
     End Sub
 
     Public Sub Cleartable()
@@ -743,9 +743,9 @@ Public Class Props
     ''' <summary>Selects the first cell from (row, column) on that holds the text.</summary>
     Public Sub Searchwithselect(ByVal text As Object, ByVal ignoreCase As Object, ByVal selectIt As Object, ByVal row As Object, ByVal column As Object)
         Dim compare As CompareMethod = If(returnBoolean(ignoreCase), CompareMethod.Text, CompareMethod.Binary)
-        For r As Integer = Math.Max(0, N(row)) To Grid.Rows.Count - 1
-            For c As Integer = If(r = N(row), Math.Max(0, N(column)), 0) To Grid.Columns.Count - 1
-                If InStr(CStr(If(Grid.Rows(r).Cells(c).Value, "")), S(text), compare) > 0 Then
+        For r As Integer = Math.Max(0, AsNumber(row)) To Grid.Rows.Count - 1
+            For c As Integer = If(r = AsNumber(row), Math.Max(0, AsNumber(column)), 0) To Grid.Columns.Count - 1
+                If InStr(CStr(If(Grid.Rows(r).Cells(c).Value, "")), AsText(text), compare) > 0 Then
                     If returnBoolean(selectIt) Then
                         Grid.ClearSelection()
                         Grid.CurrentCell = Grid.Rows(r).Cells(c)
@@ -827,7 +827,7 @@ Public Class Props
     Public Sub OpenAccess(ByVal file As Object, ByVal table As Object)
         Dim rows As List(Of Object())
         Try
-            rows = Selected(file, "SELECT * FROM " & S(table))
+            rows = Selected(file, "SELECT * FROM " & AsText(table))
         Catch ex As Exception
             Return
         End Try
@@ -836,13 +836,13 @@ Public Class Props
 
     ''' <summary>Fills this table with what the query selects (kind "access"); the values given fill its "?" parameters.</summary>
     Public Sub SQLqueryselect(ByVal kind As Object, ByVal file As Object, ByVal sql As Object, ByVal ParamArray values As Object())
-        Fill(Selected(file, S(sql), values))
+        Fill(Selected(file, AsText(sql), values))
     End Sub
 
     ''' <summary>Runs a statement (kind "access"); the values given fill its "?" parameters in turn.</summary>
     Public Sub SQLqueryinto(ByVal kind As Object, ByVal file As Object, ByVal sql As Object, ByVal ParamArray values As Object())
         Using connection As IDbConnection = Database(file), command As IDbCommand = connection.CreateCommand()
-            command.CommandText = S(sql)
+            command.CommandText = AsText(sql)
             Bind(command, values)
             command.ExecuteNonQuery()
         End Using
@@ -851,7 +851,7 @@ Public Class Props
     Private Shared Sub Bind(ByVal command As IDbCommand, ByVal values As Object())
         For Each value As Object In values
             Dim parameter As IDbDataParameter = command.CreateParameter()
-            parameter.Value = Un(value)
+            parameter.Value = Unwrapped(value)
             command.Parameters.Add(parameter)
         Next
     End Sub

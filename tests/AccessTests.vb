@@ -3,27 +3,27 @@ Public Class AccessTests
     Private ReadOnly grid As DataGridView, database As String = DataPath("access", "db_keyroll.accdb")
 
     Public Sub New()
-        Up()
+        BringUp()
         CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
-        grid = O("Окно1.Таблица1")
+        grid = Obj("Окно1.Таблица1")
         For Each made As String In IO.Directory.GetFiles(DataPath("access"))
             IO.File.Delete(made)
         Next
         Databases.Make(DataPath())
-        CType(O("Окно1.ГалочкаБаза"), CheckBox).Checked = True
+        CType(Obj("Окно1.ГалочкаБаза"), CheckBox).Checked = True
         Click("Окно1.КнопкаЗащита")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        CType(O("Окно1.ГалочкаБаза"), CheckBox).Checked = False
+        CType(Obj("Окно1.ГалочкаБаза"), CheckBox).Checked = False
         Click("Окно1.КнопкаЗащита")
     End Sub
 
     ''' <summary>A column of the database table, as the program's own query reads it.</summary>
     Private Function Column(ByVal table As String, ByVal name As String) As String()
-        O("Окно3.Таблица2").Props.SQLqueryselect("access", database, "SELECT " & name & " FROM " & table)
-        Dim values As String() = Enumerable.Range(0, CInt(O("Окно3.Таблица2").Props.Getlastrow(""))).Select(Function(r) CStr(O("Окно3.Таблица2").Props.Itemvalue(r, 0))).ToArray()
-        O("Окно3.Таблица2").Props.Cleartable()
+        Obj("Окно3.Таблица2").Props.SQLqueryselect("access", database, "SELECT " & name & " FROM " & table)
+        Dim values As String() = Enumerable.Range(0, CInt(Obj("Окно3.Таблица2").Props.Getlastrow(""))).Select(Function(r) CStr(Obj("Окно3.Таблица2").Props.Itemvalue(r, 0))).ToArray()
+        Obj("Окно3.Таблица2").Props.Cleartable()
         Return values
     End Function
 
@@ -32,23 +32,23 @@ Public Class AccessTests
         Dim buttons As String() = {"Защита", "Проводник", "Меню", "Стол", "Компьютер", "Enternet", "Паналь", "Настройка", "Запрет", "Процесор", "Запуск", "Конфигурация"}
         Dim files As String() = {"zashhita_sistemy", "provodnik_explorer", "menju_pusk", "rabochij_stol", "moj_kompjuter", "internet_explorer", "panel_upravlenija", "nastrojka_windows", "zapret", "processor", "zapusk_programm", "konfiguracija"}
         For i As Integer = 0 To buttons.Length - 1
-            CType(O("Окно1.Кнопка" & buttons(i)), Button).PerformClick()
-            Assert.Equal("Таблица данных Access - db_keyroll.accdb", O("Окно1.Окно1").Props.Text)
-            Assert.Equal(If(i < 11, (i + 1) & " ", ""), O("Окно3.НадписьТаблица").Props.Text)
-            Assert.Equal(IO.File.ReadAllLines(DataPath("rtf", files(i) & ".rtf"))(0).Split(vbTab(0))(1), O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+            CType(Obj("Окно1.Кнопка" & buttons(i)), Button).PerformClick()
+            Assert.Equal("Таблица данных Access - db_keyroll.accdb", Obj("Окно1.Окно1").Props.Text)
+            Assert.Equal(If(i < 11, (i + 1) & " ", ""), Obj("Окно3.НадписьТаблица").Props.Text)
+            Assert.Equal(IO.File.ReadAllLines(DataPath("rtf", files(i) & ".rtf"))(0).Split(vbTab(0))(1), Obj("Окно1.Таблица1").Props.Itemvalue(0, 1))
         Next
         For Each own In {("Мой", "my_list"), ("Тест", "test")}
-            CType(O("Окно1.Кнопка" & own.Item1), Button).PerformClick()
-            Assert.Equal("Таблица данных Access - " & own.Item2 & ".accdb", O("Окно1.Окно1").Props.Text)
-            Assert.Equal(CStr(IO.File.ReadAllLines(DataPath("rtf", own.Item2 & ".rtf")).Length), O("Окно1.Таблица1").Props.Getlastrow(""))
+            CType(Obj("Окно1.Кнопка" & own.Item1), Button).PerformClick()
+            Assert.Equal("Таблица данных Access - " & own.Item2 & ".accdb", Obj("Окно1.Окно1").Props.Text)
+            Assert.Equal(CStr(IO.File.ReadAllLines(DataPath("rtf", own.Item2 & ".rtf")).Length), Obj("Окно1.Таблица1").Props.Getlastrow(""))
         Next
-        Assert.Equal("Да", O("Окно1.Список1").Props.Enabled)
+        Assert.Equal("Да", Obj("Окно1.Список1").Props.Enabled)
 
         IO.File.Move(database, database & ".away")
         Click("Окно1.КнопкаЗащита")
         IO.File.Move(database & ".away", database)
-        Assert.Equal("Таблица данных Access - test.accdb", O("Окно1.Окно1").Props.Text)
-        Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+        Assert.Equal("Таблица данных Access - test.accdb", Obj("Окно1.Окно1").Props.Text)
+        Assert.Equal("Проверочный параметр", Obj("Окно1.Таблица1").Props.Itemvalue(0, 1))
     End Sub
 
     <Fact>
@@ -64,34 +64,34 @@ Public Class AccessTests
         Assert.Equal({"1", "2", "3"}, Column("KEYROLL1", "№"))
         Answer(Sub() KeyIn(grid, "new", Keys.Enter))
         Assert.Equal({"1", "2", "3", "4"}, Column("KEYROLL1", "№"))
-        Assert.Equal("Комментарий", O("Окно1.Таблица1").Props.Itemvalue(3, 1))
+        Assert.Equal("Комментарий", Obj("Окно1.Таблица1").Props.Itemvalue(3, 1))
         TypeInto(grid, 4, 1, "Новая строка")
         Assert.Equal({"1", "2", "3", "4", "5"}, Column("KEYROLL1", "№"))
         Assert.Equal({"Отключить автозапуск со всех дисков", "Изменено", "Запретить диспетчер задач", "Комментарий", "Комментарий"}, Column("KEYROLL1", "Комментарий"))
         Click("Окно1.КнопкаЗащита")
-        Assert.Equal({"4", "Комментарий", "Раздел"}, {0, 1, 2}.Select(Function(c) CStr(O("Окно1.Таблица1").Props.Itemvalue(3, c))))
+        Assert.Equal({"4", "Комментарий", "Раздел"}, {0, 1, 2}.Select(Function(c) CStr(Obj("Окно1.Таблица1").Props.Itemvalue(3, c))))
         grid.CurrentCell = grid.Rows(0).Cells(1)
         Click("Окно1.Всплывающее меню Список СтрокаDell")
         Assert.Equal({"2", "3", "4", "5"}, Column("KEYROLL1", "№"))
         Click("Окно1.Всплывающее меню Список УдлВсе")
         Assert.Empty(Column("KEYROLL1", "№"))
-        Assert.Equal("0", O("Окно1.Таблица1").Props.Getlastrow(""))
+        Assert.Equal("0", Obj("Окно1.Таблица1").Props.Getlastrow(""))
     End Sub
 
     <Fact>
     Public Sub SearchShowsTheMatchingRowsOrSaysNothingWasFound()
-        CType(O("Окно1.Список1"), ComboBox).SelectedItem = "Комментарий"
-        O("Окно1.ТекстЗапросов").Props.Text = "Запретить"
+        CType(Obj("Окно1.Список1"), ComboBox).SelectedItem = "Комментарий"
+        Obj("Окно1.ТекстЗапросов").Props.Text = "Запретить"
         Click("Окно1.КнопкаВывод")
         Assert.True(CodeAlg.Окно30Окно30.Visible)
-        Assert.Equal({"DisableRegistryTools", "DisableTaskMgr"}, {O("Окно3.Таблица2").Props.Itemvalue(0, 3), O("Окно3.Таблица2").Props.Itemvalue(1, 3)})
+        Assert.Equal({"DisableRegistryTools", "DisableTaskMgr"}, {Obj("Окно3.Таблица2").Props.Itemvalue(0, 3), Obj("Окно3.Таблица2").Props.Itemvalue(1, 3)})
         CodeAlg.Окно30Окно30.Close()
         TypeInto(grid, 1, 1, "Запретить ""regedit""")
-        O("Окно1.ТекстЗапросов").Props.Text = """regedit"""
+        Obj("Окно1.ТекстЗапросов").Props.Text = """regedit"""
         Click("Окно1.КнопкаВывод")
-        Assert.Equal("DisableRegistryTools", O("Окно3.Таблица2").Props.Itemvalue(0, 3))
+        Assert.Equal("DisableRegistryTools", Obj("Окно3.Таблица2").Props.Itemvalue(0, 3))
         CodeAlg.Окно30Окно30.Close()
-        O("Окно1.ТекстЗапросов").Props.Text = "нет такого"
+        Obj("Окно1.ТекстЗапросов").Props.Text = "нет такого"
         Click("Окно1.КнопкаВывод", DialogResult.OK)
         Assert.False(CodeAlg.Окно30Окно30.Visible)
     End Sub
@@ -100,23 +100,23 @@ Public Class AccessTests
     Public Sub DatabasesAreCreatedOpenedAndNotSavedAsTables()
         Click("Окно1.Инструмент СоздатьAcces")
         Assert.Equal("Access", CodeAlg.Окно20Окно20.Text)
-        O("Окно2.ТекстИмя").Props.Text = "новая"
-        CType(O("Окно2.СписокAccess"), ComboBox).SelectedItem = "mdb"
+        Obj("Окно2.ТекстИмя").Props.Text = "новая"
+        CType(Obj("Окно2.СписокAccess"), ComboBox).SelectedItem = "mdb"
         Click("Окно2.КнопкаИмя")
         Assert.False(CodeAlg.Окно20Окно20.Visible)
         Assert.Equal(IO.File.ReadAllBytes(DataPath("access", "keyroll.mdbbak")), IO.File.ReadAllBytes(DataPath("access", "новая.mdb")))
 
-        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "my_list.accdb")
+        CType(Obj("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "my_list.accdb")
         Click("Окно1.Инструмент ОткрытьAcces", DialogResult.OK)
-        Assert.Equal("Таблица данных Access - my_list.accdb", O("Окно1.Окно1").Props.Text)
-        Assert.Equal("Data\ico\Database.png", O("Окно1.НадписьТаблицы").Props.Image)
-        Assert.Equal("Пример строкового параметра", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
+        Assert.Equal("Таблица данных Access - my_list.accdb", Obj("Окно1.Окно1").Props.Text)
+        Assert.Equal("Data\ico\Database.png", Obj("Окно1.НадписьТаблицы").Props.Image)
+        Assert.Equal("Пример строкового параметра", Obj("Окно1.Таблица1").Props.Itemvalue(1, 1))
 
         IO.File.WriteAllText(DataPath("access", "плохая.accdb"), "не база")
-        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "плохая.accdb")
+        CType(Obj("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("access", "плохая.accdb")
         Click("Окно1.Инструмент ОткрытьAcces", DialogResult.OK)
-        Assert.Equal("Таблица данных Access - my_list.accdb", O("Окно1.Окно1").Props.Text)
-        Assert.Equal("Пример строкового параметра", O("Окно1.Таблица1").Props.Itemvalue(1, 1))
+        Assert.Equal("Таблица данных Access - my_list.accdb", Obj("Окно1.Окно1").Props.Text)
+        Assert.Equal("Пример строкового параметра", Obj("Окно1.Таблица1").Props.Itemvalue(1, 1))
         Click("Окно1.Инструмент СохранитьТаблицу", DialogResult.OK)
     End Sub
 
@@ -124,7 +124,7 @@ Public Class AccessTests
     Public Sub AnAccessTableIsReopenedAfterARestartAndEditedThere()
         RunChild("Окно10ГалочкаБаза0.OnClick Окно10КнопкаМеню0 Окно10Меню1_Файл_Выход0")
         Start.RaiseCreated()
-        Assert.Equal({"Таблица данных Access - db_keyroll.accdb", "Меню Пуск", "3 "}, {O("Окно1.Окно1").Props.Text, O("Окно1.НадписьТаблицы").Props.Text, O("Окно3.НадписьТаблица").Props.Text})
+        Assert.Equal({"Таблица данных Access - db_keyroll.accdb", "Меню Пуск", "3 "}, {Obj("Окно1.Окно1").Props.Text, Obj("Окно1.НадписьТаблицы").Props.Text, Obj("Окно3.НадписьТаблица").Props.Text})
         TypeInto(grid, 0, 1, "Изменено")
         Assert.Equal("Изменено", Column("KEYROLL3", "Комментарий")(0))
     End Sub

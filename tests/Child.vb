@@ -8,7 +8,7 @@ Public Module Child
         Console.OutputEncoding = Text.Encoding.GetEncoding(866)
         Start.Build()
         Start.RaiseCreated()
-        Console.WriteLine(O("Окно1.Окно1").Props.Text & "|" & O("Окно1.НадписьТаблицы").Props.Text & "|" & O("Окно1.НадписьТаблицы").Props.Image)
+        Console.WriteLine(Obj("Окно1.Окно1").Props.Text & "|" & Obj("Окно1.НадписьТаблицы").Props.Text & "|" & Obj("Окно1.НадписьТаблицы").Props.Image)
         For Each click As String In args
             Dim parts As String() = click.Split(":"c)
             If parts(0).Contains(".") Then

@@ -2,9 +2,9 @@ Public Class FileTests
     Private ReadOnly grid As DataGridView
 
     Public Sub New()
-        Up()
+        BringUp()
         CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
-        grid = O("Окно1.Таблица1")
+        grid = Obj("Окно1.Таблица1")
     End Sub
 
     <Fact>
@@ -27,13 +27,13 @@ Public Class FileTests
         Assert.False(CodeAlg.Окно20Окно20.Visible)
 
         Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.No)
-        O("Окно2.ТекстИмя").Props.Text = "scratch"
+        Obj("Окно2.ТекстИмя").Props.Text = "scratch"
         Click("Окно2.КнопкаИмя")
         Assert.False(CodeAlg.Окно20Окно20.Visible)
-        Assert.Equal("Таблица - scratch.rtf", O("Окно1.Окно1").Props.Text)
-        Assert.Equal("scratch", O("Окно1.НадписьТаблицы").Props.Text)
-        Assert.Equal("0", O("Окно1.Таблица1").Props.Getlastrow(""))
-        O("Окно1.Таблица1").Props.Rowsadd("1", "a", "HKEY_CURRENT_USER\Software\Keyroll", "b", "SZ", "c")
+        Assert.Equal("Таблица - scratch.rtf", Obj("Окно1.Окно1").Props.Text)
+        Assert.Equal("scratch", Obj("Окно1.НадписьТаблицы").Props.Text)
+        Assert.Equal("0", Obj("Окно1.Таблица1").Props.Getlastrow(""))
+        Obj("Окно1.Таблица1").Props.Rowsadd("1", "a", "HKEY_CURRENT_USER\Software\Keyroll", "b", "SZ", "c")
         Click("Окно1.Инструмент СоздатьТаблицу", DialogResult.Yes)
         Assert.Equal({"1" & vbTab & "a" & vbTab & "HKEY_CURRENT_USER\Software\Keyroll" & vbTab & "b" & vbTab & "SZ" & vbTab & "c"}, IO.File.ReadAllLines(DataPath("rtf", "scratch.rtf")))
         Click("Окно2.КнопкаОтмена")
@@ -51,34 +51,34 @@ Public Class FileTests
     Public Sub ATableOpensThroughTheDialogAndAFailedOneLeavesThePrevious()
         Click("Окно1.КнопкаЗащита")
         grid.Rows(0).Cells(1).Value = "changed"
-        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "test.rtf")
+        CType(Obj("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "test.rtf")
         Click("Окно1.Меню1 Файл Открыть", DialogResult.No, DialogResult.OK)
-        Assert.Equal("Таблица - test.rtf", O("Окно1.Окно1").Props.Text)
-        Assert.Equal("Data\ico\tablica2.png", O("Окно1.НадписьТаблицы").Props.Image)
-        Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+        Assert.Equal("Таблица - test.rtf", Obj("Окно1.Окно1").Props.Text)
+        Assert.Equal("Data\ico\tablica2.png", Obj("Окно1.НадписьТаблицы").Props.Image)
+        Assert.Equal("Проверочный параметр", Obj("Окно1.Таблица1").Props.Itemvalue(0, 1))
 
         IO.File.WriteAllText(DataPath("rtf", "bad.rtf"), "{\rtf1 no table}")
-        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "bad.rtf")
+        CType(Obj("Окно1.Окно открытия1"), runOD).Dialog.FileName = DataPath("rtf", "bad.rtf")
         Click("Окно1.Инструмент ОткрытьТаблицу", DialogResult.OK)
         IO.File.Delete(DataPath("rtf", "bad.rtf"))
-        Assert.Equal("Таблица - test.rtf", O("Окно1.Окно1").Props.Text)
-        Assert.NotEqual("1 ", O("Окно1.Таблица1").Props.Itemvalue(0, 0))
-        Assert.Equal("Проверочный параметр", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+        Assert.Equal("Таблица - test.rtf", Obj("Окно1.Окно1").Props.Text)
+        Assert.NotEqual("1 ", Obj("Окно1.Таблица1").Props.Itemvalue(0, 0))
+        Assert.Equal("Проверочный параметр", Obj("Окно1.Таблица1").Props.Itemvalue(0, 1))
     End Sub
 
     <Fact>
     Public Sub TablesSaveUnderTheirTitleOrThroughTheDialog()
         IO.File.Copy(DataPath("rtf", "test.rtf"), DataPath("rtf", "scratch2.rtf"), True)
-        O("Окно1.Таблица1").Props.Opentable(DataPath("rtf", "scratch2.rtf"))
-        O("Окно1.Окно1").Props.Text = "Таблица - scratch2.rtf"
+        Obj("Окно1.Таблица1").Props.Opentable(DataPath("rtf", "scratch2.rtf"))
+        Obj("Окно1.Окно1").Props.Text = "Таблица - scratch2.rtf"
         grid.Rows(0).Cells(1).Value = "saved"
         Click("Окно1.Инструмент СохранитьТаблицу")
         Assert.Contains("saved", IO.File.ReadAllText(DataPath("rtf", "scratch2.rtf")))
 
         IO.File.Delete(DataPath("rtf", "scratch3"))
-        O("Окно1.Окно1").Props.Text = "Таблица - scratch3"
+        Obj("Окно1.Окно1").Props.Text = "Таблица - scratch3"
         Click("Окно1.Меню1 Файл Сохранить", DialogResult.OK)
-        Assert.Equal("Таблица - scratch3", O("Окно1.Окно1").Props.Text)
+        Assert.Equal("Таблица - scratch3", Obj("Окно1.Окно1").Props.Text)
         Assert.Equal(IO.File.ReadAllText(DataPath("rtf", "scratch2.rtf")), IO.File.ReadAllText(DataPath("rtf", "scratch3")))
         IO.File.Delete(DataPath("rtf", "scratch2.rtf"))
         IO.File.Delete(DataPath("rtf", "scratch3"))
@@ -102,11 +102,11 @@ Public Class FileTests
     <Fact>
     Public Sub HistoryLoadsOnFocusAndIsCopiedAndDeleted()
         IO.File.WriteAllText(DataPath("histor.log"), "Добавлен; a. 1," & vbCrLf & "Удален раздел; b. 2," & vbCrLf)
-        Dim list As ListBox = O("Окно1.Большой список1")
+        Dim list As ListBox = Obj("Окно1.Большой список1")
         Raise(list, "OnGotFocus", EventArgs.Empty)
         Assert.Equal(2, list.Items.Count)
         list.SelectedIndex = 1
-        Assert.Equal("Удален раздел; b. 2,", O("Окно1.ТекстПуть").Props.Text)
+        Assert.Equal("Удален раздел; b. 2,", Obj("Окно1.ТекстПуть").Props.Text)
         Click("Окно1.Меню Копировать")
         Assert.Equal("Удален раздел; b. 2,", Clipboard.GetText())
         Click("Окно1.Меню Удалить")

@@ -6,7 +6,7 @@ Public Module Harness
     Private started As Boolean
 
     ''' <summary>Builds the windows and raises Created, once; the main window is shown.</summary>
-    Public Sub Up()
+    Public Sub BringUp()
         If started Then Return
         started = True
         IO.File.Delete(DataPath("recent.ini"))
@@ -16,7 +16,7 @@ Public Module Harness
     End Sub
 
     ''' <summary>The object of that unique name, as the handlers find it.</summary>
-    Public Function O(ByVal name As String) As Object
+    Public Function Obj(ByVal name As String) As Object
         Return RunProj.GetObjFromUniqName(name)
     End Function
 
@@ -37,13 +37,13 @@ Public Module Harness
 
     ''' <summary>Clicks the button or menu item of that unique name, answering the windows it opens in turn.</summary>
     Public Sub Click(ByVal name As String, ByVal ParamArray answers As DialogResult())
-        Dim target As Object = O(name)
+        Dim target As Object = Obj(name)
         Answer(Sub() target.PerformClick(), answers)
     End Sub
 
     ''' <summary>What reg prints for the arguments: the tests read and write the registry through reg, as the program does.</summary>
     Public Function Reg(ByVal arguments As String) As String
-        Return O("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
+        Return Obj("_Полезные объекты._Система").Props.Runwithresult("reg", arguments, "cp866")
     End Function
 
     ''' <summary>Runs the action, answering each modal window it opens with the next answer in turn; one past the answers is cancelled and fails the test.</summary>
@@ -134,17 +134,17 @@ Public MustInherit Class ScratchTable
     Protected ReadOnly grid As DataGridView
 
     Protected Sub New()
-        Up()
+        BringUp()
         CodeAlg.Окно10Закладки0.SelectedTab = CodeAlg.Окно10Закладки_Список0
-        grid = O("Окно1.Таблица1")
+        grid = Obj("Окно1.Таблица1")
         Reg("delete " & Key & " /f")
-        O("Окно1.Таблица1").Props.Cleartable()
+        Obj("Окно1.Таблица1").Props.Cleartable()
     End Sub
 
     ''' <summary>Adds the rows given (key, name, type, value); the first one is current.</summary>
     Protected Sub Rows(ParamArray rows As String()())
         For Each row As String() In rows
-            O("Окно1.Таблица1").Props.Rowsadd({CStr(grid.Rows.Count), "Проверка"}.Concat(row).ToArray())
+            Obj("Окно1.Таблица1").Props.Rowsadd({CStr(grid.Rows.Count), "Проверка"}.Concat(row).ToArray())
         Next
         grid.CurrentCell = grid.Rows(0).Cells(1)
     End Sub

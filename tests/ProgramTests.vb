@@ -1,14 +1,14 @@
 Public Class ProgramTests
     Public Sub New()
-        Up()
+        BringUp()
     End Sub
 
     <Fact>
     Public Sub TheAboutTextTypesItselfToTheSignatureAndTheLink()
         Click("Окно1.Меню1 Помощь О_програме")
-        Dim label As Label = O("Program.Надпись1"), timer As Timer = O("Program.Секундомер1")
+        Dim label As Label = Obj("Program.Надпись1"), timer As Timer = Obj("Program.Секундомер1")
         Assert.True(CodeAlg.Program0Program0.Visible And timer.Enabled)
-        Assert.False(CType(O("Program.Ссылка1"), Control).Visible)
+        Assert.False(CType(Obj("Program.Ссылка1"), Control).Visible)
         Dim until As Date = Date.Now.AddSeconds(60)
         While timer.Enabled AndAlso Date.Now < until
             Application.DoEvents()
@@ -16,10 +16,10 @@ Public Class ProgramTests
         End While
         Assert.StartsWith("Keyroll - менеджер твиков реестра Windows.", label.Text)
         Assert.EndsWith("- " & Date.Today.ToShortDateString() & ", TordaTro." & vbCrLf & vbCrLf & ".", label.Text)
-        Assert.Single(CStr(O("Program.Текстовый документ1").Props.Text).Split(">"c).Skip(1))
-        Assert.True(CType(O("Program.Ссылка1"), Control).Visible)
+        Assert.Single(CStr(Obj("Program.Текстовый документ1").Props.Text).Split(">"c).Skip(1))
+        Assert.True(CType(Obj("Program.Ссылка1"), Control).Visible)
         Assert.Equal(ContentAlignment.BottomCenter, label.ImageAlign)
-        Assert.Equal("Data\ico\keyroll.ico", O("Program.Надпись1").Props.Image)
+        Assert.Equal("Data\ico\keyroll.ico", Obj("Program.Надпись1").Props.Image)
         CodeAlg.Program0Program0.Close()
         Assert.False(CodeAlg.Program0Program0.Visible Or timer.Enabled)
         Assert.Equal("", label.Text)
@@ -28,16 +28,16 @@ Public Class ProgramTests
     <Fact>
     Public Sub TheKeysPanelOpensAndCloses()
         Click("Окно1.Меню1 Помощь Клавиши")
-        Assert.True(CodeAlg.Program0Program0.Visible And CType(O("Program.Панель 1"), Control).Visible)
+        Assert.True(CodeAlg.Program0Program0.Visible And CType(Obj("Program.Панель 1"), Control).Visible)
         Assert.Equal(1.0, CodeAlg.Program0Program0.Opacity)
-        Assert.Contains("Enter", CType(O("Program.НадписьКлава"), Control).Text)
-        MouseClick(O("Program.НадписьКлава2"), CType(O("Program.НадписьКлава2"), Control).ClientRectangle)
+        Assert.Contains("Enter", CType(Obj("Program.НадписьКлава"), Control).Text)
+        MouseClick(Obj("Program.НадписьКлава2"), CType(Obj("Program.НадписьКлава2"), Control).ClientRectangle)
         Assert.Equal(FormBorderStyle.FixedToolWindow, CodeAlg.Program0Program0.FormBorderStyle)
         CodeAlg.Program0Program0.FormBorderStyle = FormBorderStyle.Sizable
-        MouseClick(O("Program.НадписьКлава"), CType(O("Program.НадписьКлава"), Control).ClientRectangle)
+        MouseClick(Obj("Program.НадписьКлава"), CType(Obj("Program.НадписьКлава"), Control).ClientRectangle)
         Assert.Equal(FormBorderStyle.FixedToolWindow, CodeAlg.Program0Program0.FormBorderStyle)
         Click("Program.КнопкаВыкл")
-        Assert.False(CodeAlg.Program0Program0.Visible Or CType(O("Program.Панель 1"), Control).Visible)
+        Assert.False(CodeAlg.Program0Program0.Visible Or CType(Obj("Program.Панель 1"), Control).Visible)
         Assert.Equal(0.85, CodeAlg.Program0Program0.Opacity, 2)
     End Sub
 
@@ -53,13 +53,13 @@ Public Class ProgramTests
     Public Sub TypedKeysReachTheTextBoxes()
         For Each box As String In {"Окно1.ТекстПуть", "Окно1.ТекстЗапросов", "Окно1.ТекстКомент", "Окно1.ТекстДаные", "Окно2.ТекстИмя"}
             Dim typed As New KeyPressEventArgs("a"c)
-            Raise(O(box), "OnKeyPress", typed)
+            Raise(Obj(box), "OnKeyPress", typed)
             Assert.False(typed.Handled, box)
         Next
-        CType(O("Окно1.ТекстКомент"), TextBox).ReadOnly = True
+        CType(Obj("Окно1.ТекстКомент"), TextBox).ReadOnly = True
         Dim dropped As New KeyPressEventArgs("a"c)
-        Raise(O("Окно1.ТекстКомент"), "OnKeyPress", dropped)
-        CType(O("Окно1.ТекстКомент"), TextBox).ReadOnly = False
+        Raise(Obj("Окно1.ТекстКомент"), "OnKeyPress", dropped)
+        CType(Obj("Окно1.ТекстКомент"), TextBox).ReadOnly = False
         Assert.True(dropped.Handled)
     End Sub
 End Class

@@ -9,16 +9,16 @@ Public Class RegistryTests
 
     <Fact>
     Public Sub TheRightsCheckRunsAtStartAndOnAdminClickAndHover()
-        Dim admin As ToolStripMenuItem = O("Окно1.Меню1 Настройки Админ")
+        Dim admin As ToolStripMenuItem = Obj("Окно1.Меню1 Настройки Админ")
         Dim expected As String = If(Environment.UserName = "root", "Администратор", "Пользователь")
-        Assert.Equal(expected, O("Окно1.НадписьАдмин").Props.Text)
-        O("Окно1.НадписьАдмин").Props.Text = ""
+        Assert.Equal(expected, Obj("Окно1.НадписьАдмин").Props.Text)
+        Obj("Окно1.НадписьАдмин").Props.Text = ""
         admin.PerformClick()
-        Assert.Equal(expected, O("Окно1.НадписьАдмин").Props.Text)
-        O("Окно1.НадписьАдмин").Props.Text = ""
+        Assert.Equal(expected, Obj("Окно1.НадписьАдмин").Props.Text)
+        Obj("Окно1.НадписьАдмин").Props.Text = ""
         Raise(admin, "OnMouseEnter", EventArgs.Empty)
-        Assert.Equal(expected, O("Окно1.НадписьАдмин").Props.Text)
-        Assert.Equal(Environment.UserName = "root", admin.Checked And CType(O("Окно1.Меню1 Настройки Реестр"), ToolStripItem).Enabled)
+        Assert.Equal(expected, Obj("Окно1.НадписьАдмин").Props.Text)
+        Assert.Equal(Environment.UserName = "root", admin.Checked And CType(Obj("Окно1.Меню1 Настройки Реестр"), ToolStripItem).Enabled)
     End Sub
 
     <Fact>
@@ -28,20 +28,20 @@ Public Class RegistryTests
         Rows({Key, "", "", ""}, {Key, "Имя", "", ""}, {Key & "\Missing", "x", "", ""})
         MouseClick(grid, grid.GetCellDisplayRectangle(-1, 1, False))
         Assert.Equal(1, grid.CurrentCell.RowIndex)
-        Assert.Equal({"DWORD", "0x7"}, {O("Окно1.Таблица1").Props.Itemvalue(1, 4), O("Окно1.Таблица1").Props.Itemvalue(1, 5)})
+        Assert.Equal({"DWORD", "0x7"}, {Obj("Окно1.Таблица1").Props.Itemvalue(1, 4), Obj("Окно1.Таблица1").Props.Itemvalue(1, 5)})
 
         grid.CurrentCell = grid.Rows(0).Cells(1)
         Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-        Assert.Equal({"SZ", "по умолчанию"}, {O("Окно1.Таблица1").Props.Itemvalue(0, 4), O("Окно1.Таблица1").Props.Itemvalue(0, 5)})
+        Assert.Equal({"SZ", "по умолчанию"}, {Obj("Окно1.Таблица1").Props.Itemvalue(0, 4), Obj("Окно1.Таблица1").Props.Itemvalue(0, 5)})
 
         grid.CurrentCell = grid.Rows(0).Cells(1)
         Assert.True(grid.BeginEdit(True))
         grid.EditingControl.Text = "Изменено"
         Answer(Sub() MouseClick(grid, grid.GetCellDisplayRectangle(-1, 2, False)), DialogResult.OK)
         Assert.Equal(2, grid.CurrentCell.RowIndex)
-        Assert.StartsWith("Ошибка: Не удается найти", O("Окно1.ТекстДаные").Props.Text)
+        Assert.StartsWith("Ошибка: Не удается найти", Obj("Окно1.ТекстДаные").Props.Text)
         Click("Окно1.Инструмент Отмена")
-        Assert.Equal("Проверка", O("Окно1.Таблица1").Props.Itemvalue(0, 1))
+        Assert.Equal("Проверка", Obj("Окно1.Таблица1").Props.Itemvalue(0, 1))
     End Sub
 
     <Fact>
@@ -54,7 +54,7 @@ Public Class RegistryTests
         Click("Окно1.Всплывающее меню Список Изменение", DialogResult.OK, DialogResult.OK)
         Assert.Equal("0xc", Value(Key, "Параметр"))
         grid.CurrentCell = grid.Rows(2).Cells(1)
-        O("Окно1.ТекстПуть").Props.Text = Key
+        Obj("Окно1.ТекстПуть").Props.Text = Key
         Click("Окно1.Всплывающее меню Список Изменение", DialogResult.OK, DialogResult.OK)
         Assert.Equal("умолчание", Value(Key, ""))
         Dim log As String() = IO.File.ReadAllLines(DataPath("histor.log"))

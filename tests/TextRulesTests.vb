@@ -2,8 +2,8 @@ Public Class TextRulesTests
     Private ReadOnly text As Object
 
     Public Sub New()
-        Up()
-        text = O("_Полезные объекты._Текст").Props
+        BringUp()
+        text = Obj("_Полезные объекты._Текст").Props
     End Sub
 
     <Fact>

@@ -29,7 +29,7 @@ Public Class TweakTests
         Dim listed As ToolStripItem() = strip.Items.Cast(Of ToolStripItem).Where(Function(item) item.Placement = ToolStripItemPlacement.Overflow).ToArray()
         Assert.Single(listed.Select(Function(item) item.Bounds.X & " " & item.Bounds.Width).Distinct())
         Assert.Equal(listed.Length, listed.Select(Function(item) item.Bounds.Y).Distinct().Count())
-        Dim tweak As ToolStripItem = O("Окно1.ИнструментТвик")
+        Dim tweak As ToolStripItem = Obj("Окно1.ИнструментТвик")
         Dim files As String() = NewFiles("tvik", Sub() Answer(Sub() MouseClick(overflow, tweak.Bounds), DialogResult.OK))
         Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Имя""=""значение""", Assert.Single(files))
         grid.CurrentCell = grid.Rows(1).Cells(1)
@@ -42,7 +42,7 @@ Public Class TweakTests
         For i As Integer = 0 To lines.Length - 1
             Dim file As String = DataPath("tvik", "import_" & i & ".reg")
             IO.File.WriteAllText(file, "Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & If(i = 3, "[-", "[") & Key & "]" & vbCrLf & lines(i) & vbCrLf, Text.Encoding.Unicode)
-            CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = file
+            CType(Obj("Окно1.Окно открытия1"), runOD).Dialog.FileName = file
             Click("Окно1.ИнструментовИмпортТвик", DialogResult.OK)
             IO.File.Delete(file)
         Next
@@ -72,7 +72,7 @@ Public Class TweakTests
         Dim hive As String = DataPath("save", "kust_KeyrollTest.hiv")
         Assert.True(IO.File.Exists(hive))
         Reg("delete " & Key & "\Sub /f")
-        CType(O("Окно1.Окно открытия1"), runOD).Dialog.FileName = hive
+        CType(Obj("Окно1.Окно открытия1"), runOD).Dialog.FileName = hive
         Click("Окно1.ИнструментКустВостановить", DialogResult.OK, DialogResult.OK)
         Assert.Contains("Имя    REG_SZ    1", Reg("query " & Key & "\Sub /v Имя"))
         Assert.StartsWith("Восстановление куста; " & Key & "; Файл " & hive, IO.File.ReadAllText(DataPath("histor.log")))
@@ -86,11 +86,11 @@ Public Class TweakTests
     <Fact>
     Public Sub TheTableIsExportedWithItsProgressAndCanBeStopped()
         Rows({Key, "Первый", "SZ", "1"}, {Key, "", "SZ", "2"}, {Key, "Третий", "DWORD", "3"})
-        Dim item As ToolStripItem = O("Окно1.ИнструментовТаблицаЭкспорт")
+        Dim item As ToolStripItem = Obj("Окно1.ИнструментовТаблицаЭкспорт")
         Dim text As String = Assert.Single(NewFiles("export", Sub() Click("Окно1.ИнструментовТаблицаЭкспорт", DialogResult.OK)))
         Assert.Equal("Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Первый""=""1""" & vbCrLf & vbCrLf &
                      "[" & Key & "]" & vbCrLf & "@=""2""" & vbCrLf & vbCrLf & "[" & Key & "]" & vbCrLf & """Третий""=dword:00000003" & vbCrLf & vbCrLf, text)
-        Assert.Equal("3", O("Окно3.НадписьОстаток").Props.Text)
+        Assert.Equal("3", Obj("Окно3.НадписьОстаток").Props.Text)
         Assert.False(CodeAlg.Progress0Progress0.Visible)
         Assert.True(item.Enabled)
 
@@ -102,26 +102,26 @@ Public Class TweakTests
                                  End Sub
         stopper.Start()
         text = Assert.Single(NewFiles("export", Sub() Click("Окно1.ИнструментовТаблицаЭкспорт", DialogResult.OK)))
-        Assert.NotEqual("3", O("Окно3.НадписьОстаток").Props.Text)
+        Assert.NotEqual("3", Obj("Окно3.НадписьОстаток").Props.Text)
         Assert.Contains("Первый", text)
         Assert.DoesNotContain("Третий", text)
 
         CodeAlg.Progress0Progress0.Show()
-        O("Progress.ПамятьСкорость").Props.Value = "5"
-        CType(O("Progress.СекундомерСек"), Timer).Enabled = False
-        Raise(O("Progress.Секундомер1"), "OnTick", EventArgs.Empty)
-        Assert.Equal({"5", "0"}, {O("Progress.НадписьСкорость").Props.Text, O("Progress.ПамятьСкорость").Props.Value})
-        Assert.True(CType(O("Progress.СекундомерСек"), Timer).Enabled)
-        O("Окно3.НадписьСтроки").Props.Text = "125"
-        O("Окно3.НадписьОстаток").Props.Text = "5"
-        Raise(O("Progress.СекундомерСек"), "OnTick", EventArgs.Empty)
-        Assert.Equal("2", O("Progress.НадписьЗначение").Props.Text)
-        Raise(O("Progress.Секундомер1"), "OnTick", EventArgs.Empty)
-        Raise(O("Progress.СекундомерСек"), "OnTick", EventArgs.Empty)
-        Assert.Equal({"0", "2"}, {O("Progress.НадписьСкорость").Props.Text, O("Progress.НадписьЗначение").Props.Text})
-        Assert.True(CType(O("Progress.Панель 1"), Control).Visible)
-        CType(O("Progress.Секундомер1"), Timer).Stop()
-        CType(O("Progress.СекундомерСек"), Timer).Stop()
+        Obj("Progress.ПамятьСкорость").Props.Value = "5"
+        CType(Obj("Progress.СекундомерСек"), Timer).Enabled = False
+        Raise(Obj("Progress.Секундомер1"), "OnTick", EventArgs.Empty)
+        Assert.Equal({"5", "0"}, {Obj("Progress.НадписьСкорость").Props.Text, Obj("Progress.ПамятьСкорость").Props.Value})
+        Assert.True(CType(Obj("Progress.СекундомерСек"), Timer).Enabled)
+        Obj("Окно3.НадписьСтроки").Props.Text = "125"
+        Obj("Окно3.НадписьОстаток").Props.Text = "5"
+        Raise(Obj("Progress.СекундомерСек"), "OnTick", EventArgs.Empty)
+        Assert.Equal("2", Obj("Progress.НадписьЗначение").Props.Text)
+        Raise(Obj("Progress.Секундомер1"), "OnTick", EventArgs.Empty)
+        Raise(Obj("Progress.СекундомерСек"), "OnTick", EventArgs.Empty)
+        Assert.Equal({"0", "2"}, {Obj("Progress.НадписьСкорость").Props.Text, Obj("Progress.НадписьЗначение").Props.Text})
+        Assert.True(CType(Obj("Progress.Панель 1"), Control).Visible)
+        CType(Obj("Progress.Секундомер1"), Timer).Stop()
+        CType(Obj("Progress.СекундомерСек"), Timer).Stop()
         CodeAlg.Progress0Progress0.Close()
     End Sub
 End Class
